@@ -1,0 +1,143 @@
+Imports Microsoft.Win32
+Imports Microsoft.VisualBasic
+Imports DevExpress.XtraBars
+Imports DevExpress.XtraBars.Docking2010
+Imports DevExpress.XtraEditors
+Imports DevExpress.XtraEditors.ButtonPanel
+Imports DevExpress.XtraEditors.Controls
+
+Partial Public Class FrmMainTrophées
+    Inherits DevExpress.XtraBars.ToolbarForm.ToolbarForm
+
+    '#Région " MENU BTN - RECENTS "
+
+    Private Sub BtnRécentsMenu_GetItemData(sender As Object, e As EventArgs) Handles btnRécentsMenu.GetItemData
+        Dim lstFichiersRécents As New List(Of String)
+
+        GetFichiersRécents(lstFichiersRécents)
+
+        ' Cleared on each refill so entries from an earlier opening of the menu don't pile up.
+        btnRécentsMenu.Strings.Clear()
+        For Each Fichier As String In lstFichiersRécents
+            ' The check comes before Add, so the menu never shows more than six recent files,
+            ' whatever GetFichiersRécents returns.
+            If btnRécentsMenu.Strings.Count = 6 Then Exit For
+            btnRécentsMenu.Strings.Add(Fichier)
+        Next
+
+    End Sub
+
+    '#End Région
+
+    '#Région " PANNEAU DU BOUTON DES PANNEAUX "
+
+    Private Sub AfficherPanneau(ByVal IdPanneau As String)
+        Dim Bouton As DevExpress.XtraEditors.ButtonPanel.BaseButton
+
+        For Each BtnActif As Object In ButtonPanel.Buttons
+            If TypeOf BtnActif Is WindowsUIButton Then
+                Bouton = CType(BtnActif, WindowsUIButton)
+                ' Buttons are matched on their Tag text. Every button whose tag equals IdPanneau
+                ' gets checked.
+                If ((Bouton.Tag).ToString = IdPanneau) Then
+                    Bouton.Checked = True
+                End If
+            End If
+        Next BtnActif
+    End Sub
+
+    '#End Région
+
+    '#Région " ENREGISTRER SOUS "
+
+    Private Sub BtnEnregistrerSous_ItemClick(sender As Object, e As ItemClickEventArgs) Handles btnEnregistrerSous.ItemClick
+        ' True selects the save-as path, unlike a plain save.
+        Enregistrer(True)
+    End Sub
+
+    '#End Région
+
+    '#Région " RENOMMER "
+
+    Private Sub LbNomTrophée_Click(sender As Object, e As EventArgs) Handles lbNomTrophée.Click
+        Dim x As TextEdit
+
+        lbNomTrophée.Hide()
+        x = edtSaisieNom
+
+        x.Font = lbNomTrophée.Font
+
+        ' The offsets (+1, -2) line the editor's text up with the label it covers. The size
+        ' matches the label.
+        x.SetBounds(lbNomTrophée.Left + 1, lbNomTrophée.Top - 2, lbNomTrophée.Width, lbNomTrophée.Height)
+        x.BringToFront()
+        x.BorderStyle = BorderStyles.NoBorder
+        x.Text = lbNomTrophée.Text
+
+        x.Show()
+        ' Selecting everything lets the first keystroke replace the whole name.
+        x.SelectAll()
+        x.Focus()
+
+    End Sub
+
+    Private Sub ValiderNvNomTrophée()
+        edtSaisieNom.Hide()
+        ' A blank name or no open trophy keeps the current name. The editor is still hidden.
+        If edtSaisieNom.Text.Trim.Length = 0 Then Exit Sub
+        If (Trophée Is Nothing) = True Then Exit Sub
+
+        Trophée.Nom = edtSaisieNom.Text.Trim
+
+        ' Format correct est appliqué dans "TrophéeModifié" appelé ci-dessous.
+        lbNomTrophée.Text = edtSaisieNom.Text.Trim
+        lbNomTrophée.Show()
+
+        TrophéeModifié()
+
+    End Sub
+
+    Private Sub EdtSaisieNom_KeyUp(sender As Object, e As KeyEventArgs) Handles edtSaisieNom.KeyUp
+        If e.KeyCode = Keys.Enter Then ValiderNvNomTrophée()
+        If e.KeyCode = Keys.Escape Then edtSaisieNom.Hide()
+
+        ' Réafficher le nom de Trophée.
+        ' Ok même lorsque l'on appuie "TAB" avant "ESCAPE"... Y'à pas de "Tabulation" dans la zone de saisie du nom.
+        lbNomTrophée.Show()
+    End Sub
+
+    Private Sub EdtSaisieNom_Leave(sender As Object, e As EventArgs) Handles edtSaisieNom.Leave
+        ValiderNvNomTrophée()
+    End Sub
+
+    '#End Région
+
+    '#Région " Calculer Classement "
+
+    Private Sub BtnMajClassementEtRégénérationClax_Click(sender As Object, e As EventArgs) Handles btnMajClassementEtRégénérationClax.Click
+        CalculerClassementEtRégénérerFichierClax()
+    End Sub
+
+    '#End Région
+
+    '#Région " A la fermeture de la fenêtre "
+
+
+    Private Sub FrmMainTrophées_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+
+        If TrophéeOuvert Then
+            ' Closing is cancelled when FermerTrophéeOuvert returns False, so the trophy stays
+            ' open.
+            If Not FermerTrophéeOuvert() Then e.Cancel = True
+        End If
+    End Sub
+
+    '#End Région
+
+    <System.Diagnostics.DebuggerNonUserCode()>
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then components.Dispose()
+        MyBase.Dispose(disposing)
+    End Sub
+
+End Class

@@ -1,0 +1,4 @@
+Partial Class FrmMainTrophées
+    Inherits DevExpress.XtraBars.ToolbarForm.ToolbarForm
+
+End Class
