@@ -46,6 +46,19 @@ Partial Public Class FrmMainTrophées
         Next BtnActif
     End Sub
 
+    ''' <summary>
+    ''' The check buttons E, R and C show their page, whether clicked or checked by AfficherPanneau.
+    ''' </summary>
+    Private Sub ButtonPanel_ButtonClick(sender As Object, e As ButtonEventArgs) Handles ButtonPanel.ButtonClick, ButtonPanel.ButtonChecked
+        Select Case e.Button.Tag.ToString
+            Case "O"
+                ' TODO issue 5: open a trophy
+            Case "E" : NavigationFrame.SelectedPage = NavPageEpreuves
+            Case "R" : NavigationFrame.SelectedPage = NavPageRègles
+            Case "C" : NavigationFrame.SelectedPage = NavPageClassement
+        End Select
+    End Sub
+
     '#End Région
 
     '#Région " ENREGISTRER SOUS "

@@ -342,6 +342,68 @@ Partial Public Class FrmMainTrophées
 
     End Sub
 
+    ''' <summary>
+    ''' Makes available what needs an open trophy: saving, closing, the name, the page buttons and
+    ''' the pages. New and Open stay available.
+    ''' </summary>
+    Private Sub MajAffichagePrincipal()
+        btnEnregistrer.Enabled = TrophéeOuvert AndAlso ModVariablesTrophées.TrophéeModifié
+        btnEnregistrerSous.Enabled = TrophéeOuvert
+        btnFermer.Enabled = TrophéeOuvert
+        lbNomTrophée.Visible = TrophéeOuvert
+        NavigationFrame.Enabled = TrophéeOuvert
+        For Each oElem As Object In ButtonPanel.Buttons
+            If TypeOf oElem Is DevExpress.XtraBars.Docking2010.WindowsUIButton AndAlso CType(oElem, DevExpress.XtraBars.Docking2010.WindowsUIButton).Tag.ToString <> "O" Then
+                CType(oElem, DevExpress.XtraBars.Docking2010.WindowsUIButton).Enabled = TrophéeOuvert
+            End If
+        Next oElem
+    End Sub
+
+    ''' <summary>
+    ''' Shows a progress text in the status bar at once; an empty text hides it.
+    ''' </summary>
+    Public Sub AfficherInfo(texte As String)
+        lbInfoStatus.Text = texte
+        lbInfoStatus.Visible = texte.Length > 0
+        lbInfoStatus.Refresh()
+    End Sub
+
+    Public Sub InitDataSetColonnesEpreuves()
+        ' TODO issue 5
+    End Sub
+
+    Public Sub InitAffichageColonnesGrilleClassement()
+        ' TODO issue 5
+    End Sub
+
+    Private Sub GetFichiersRécents(lstFichiersRécents As List(Of String))
+        ' TODO issue 5
+    End Sub
+
+    Private Sub MajFichiersRécents(fichier As String)
+        ' TODO issue 5
+    End Sub
+
+    Private Function FermerTrophéeOuvert() As Boolean
+        ' TODO issue 5
+    End Function
+
+    Private Sub MajCboListeClésFusion()
+        ' TODO issue 6
+    End Sub
+
+    Private Sub AEpreuve_Suppression(sender As Object, e As EventArgs)
+        ' TODO issue 6
+    End Sub
+
+    Private Sub AEpreuve_ModifChemin(sender As Object, e As EventArgs)
+        ' TODO issue 6
+    End Sub
+
+    Private Sub CalculerClassementEtRégénérerFichierClax()
+        ' TODO issue 7
+    End Sub
+
 #End Region
 
     Private Sub BtnEnregistrer_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnEnregistrer.ItemClick

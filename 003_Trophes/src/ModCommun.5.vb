@@ -15,11 +15,6 @@ Imports System.Windows
 Partial Module ModCommun
 
     ''' <summary>
-    ''' Win32 message that turns a control's repainting off or back on.
-    ''' </summary>
-    Public Const WM_SETREDRAW As Integer = 11
-
-    ''' <summary>
     ''' Détermine si une valeur est sélecteur icu
     ''' </summary>
     ''' <param name="sélecteur"></param>
@@ -592,6 +587,10 @@ Partial Module ModCommun
         Else
             url = url.Replace("https:", "http:")
         End If
+    End Sub
+
+    Public Sub TraiteURLEvnoliaHTTPSOuPas(ByRef url As String)
+        TraiteURLGenialpHTTPSOuPas(url)
     End Sub
 
     ''' <summary>

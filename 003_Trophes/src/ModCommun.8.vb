@@ -70,6 +70,16 @@ Partial Public Module ModCommun
         End Function
     End Class
 
+    ''' <summary>
+    ''' Escape cancels the dialog and is not passed on (False); any other key goes on to the base
+    ''' handler (True).
+    ''' </summary>
+    Public Function ProcessCmdKeyPourEchapSurDialog(dialogue As Form, ByRef msg As System.Windows.Forms.Message, keyData As Keys) As Boolean
+        If keyData <> Keys.Escape Then Return True
+        dialogue.DialogResult = DialogResult.Cancel
+        Return False
+    End Function
+
     Public Class TInfosUtilisateurLicence
         Public Récupérées As Boolean
         Public LicenceOptionCarto As Boolean

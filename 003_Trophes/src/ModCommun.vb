@@ -176,6 +176,21 @@ Partial Public Module ModCommun
 
     End Function
 
+    ''' <summary>
+    ''' The folder picker of SélectionDossier: starts in InitialFolder and returns the choice in Folder.
+    ''' </summary>
+    Public Class OpenFolderDialog
+        Public Property InitialFolder As String
+        Public Property Folder As String
+
+        Public Function ShowDialog(owner As IWin32Window) As DialogResult
+            Using fb As New FolderBrowserDialog With {.SelectedPath = InitialFolder}
+                ShowDialog = fb.ShowDialog(owner)
+                Folder = fb.SelectedPath
+            End Using
+        End Function
+    End Class
+
     '===== Teste la connextion à Internet et avertit si elle n'est pas possible
     Public Function TestConnexionInternet(Optional muet As Boolean = False) As Boolean
         ' IsAvailable only reports that a network interface is up. No server is contacted.
