@@ -633,7 +633,6 @@ Namespace DevExpress.XtraGrid.Views.Grid
                 g.ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.DisableResizing
                 g.ColumnHeadersHeight = ColumnPanelRowHeight
             End If
-            g.AutoSizeRowsMode = If(OptionsView.RowAutoHeight, DataGridViewAutoSizeRowsMode.DisplayedCells, DataGridViewAutoSizeRowsMode.None)
         End Sub
 
         ''' Widens the columns to their contents.
