@@ -27,6 +27,36 @@ Partial Public Class FrmMainTrophées
 
     End Sub
 
+    Private Sub BtnRécentsMenu_ListItemClick(sender As Object, e As ListItemClickEventArgs) Handles btnRécentsMenu.ListItemClick
+        ChargerTrophée(btnRécentsMenu.Strings(e.Index))
+    End Sub
+
+    '#End Région
+
+    '#Région " NOUVEAU, OUVRIR, FERMER "
+
+    Private Sub BtnNouveau_ItemClick(sender As Object, e As ItemClickEventArgs) Handles btnNouveau.ItemClick
+        If TrophéeOuvert AndAlso Not FermerTrophéeOuvert() Then Exit Sub
+        Trophée = New TTrophée(ModCommun.ChargerChaîne(2000))
+        ChargerTrophée()
+    End Sub
+
+    Private Sub BtnOuvrir_ItemClick(sender As Object, e As ItemClickEventArgs) Handles btnOuvrir.ItemClick
+        OuvrirTrophée()
+    End Sub
+
+    Private Sub OuvrirTrophée()
+        Dim fDlgOpen As New OpenFileDialog
+        With fDlgOpen
+            .Filter = ModCommun.ChargerChaîne(162) & " (*.tph)|*.tph"
+            If .ShowDialog() = DialogResult.OK Then ChargerTrophée(.FileName)
+        End With
+    End Sub
+
+    Private Sub BtnFermer_ItemClick(sender As Object, e As ItemClickEventArgs) Handles btnFermer.ItemClick
+        FermerTrophéeOuvert()
+    End Sub
+
     '#End Région
 
     '#Région " PANNEAU DU BOUTON DES PANNEAUX "
@@ -47,12 +77,12 @@ Partial Public Class FrmMainTrophées
     End Sub
 
     ''' <summary>
-    ''' The check buttons E, R and C show their page, whether clicked or checked by AfficherPanneau.
+    ''' The check buttons E, R and C show their page, whether clicked or checked by AfficherPanneau;
+    ''' the push button O opens a trophy.
     ''' </summary>
     Private Sub ButtonPanel_ButtonClick(sender As Object, e As ButtonEventArgs) Handles ButtonPanel.ButtonClick, ButtonPanel.ButtonChecked
         Select Case e.Button.Tag.ToString
-            Case "O"
-                ' TODO issue 5: open a trophy
+            Case "O" : OuvrirTrophée()
             Case "E" : NavigationFrame.SelectedPage = NavPageEpreuves
             Case "R" : NavigationFrame.SelectedPage = NavPageRègles
             Case "C" : NavigationFrame.SelectedPage = NavPageClassement
@@ -126,6 +156,29 @@ Partial Public Class FrmMainTrophées
     '#End Région
 
     '#Région " Calculer Classement "
+
+    Private Sub BtnMajClassement_Click(sender As Object, e As EventArgs) Handles btnMajClassement.Click
+        CalculTrophée()
+        AffichageClassement()
+    End Sub
+
+    Private Sub BtnExportVersClax_Click(sender As Object, e As EventArgs) Handles btnExportVersClax.Click
+        Dim nomFichier As String = ChoisirFichierClax()
+        If nomFichier <> "" Then GénérerFichierClax(nomFichier)
+    End Sub
+
+    ''' <summary>
+    ''' Asks where to write the standing as a race file; "" when cancelled.
+    ''' </summary>
+    Private Function ChoisirFichierClax() As String
+        Dim fDlgSave As New SaveFileDialog
+        With fDlgSave
+            .Filter = ModCommun.ChargerChaîne(2300) & " (*.clax)|*.clax"
+            .DefaultExt = ".clax"
+            If .ShowDialog() = DialogResult.OK Then Return .FileName
+        End With
+        Return ""
+    End Function
 
     Private Sub BtnMajClassementEtRégénérationClax_Click(sender As Object, e As EventArgs) Handles btnMajClassementEtRégénérationClax.Click
         CalculerClassementEtRégénérerFichierClax()

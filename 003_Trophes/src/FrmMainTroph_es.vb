@@ -368,40 +368,186 @@ Partial Public Class FrmMainTrophées
         lbInfoStatus.Refresh()
     End Sub
 
+    ''' <summary>
+    ''' Rebuilds the race columns of DTClass: "Epr" plus the race index, one per race of Trophée.
+    ''' </summary>
     Public Sub InitDataSetColonnesEpreuves()
-        ' TODO issue 5
+        For i As Integer = DTClass.Columns.Count - 1 To 0 Step -1
+            If DTClass.Columns(i).ColumnName.StartsWith("Epr") Then DTClass.Columns.RemoveAt(i)
+        Next
+        For i As Integer = 0 To Trophée.NbEpreuves - 1
+            DTClass.Columns.Add("Epr" & i)
+        Next
     End Sub
 
+    ''' <summary>
+    ''' Shows the race columns in the standing grid, before the participations, each captioned
+    ''' with the race's public name or else its name.
+    ''' </summary>
     Public Sub InitAffichageColonnesGrilleClassement()
-        ' TODO issue 5
+        For i As Integer = gvClass.Columns.Count - 1 To 0 Step -1
+            If gvClass.Columns(i).FieldName.StartsWith("Epr") Then gvClass.Columns.RemoveAt(i)
+        Next
+        For i As Integer = 0 To Trophée.NbEpreuves - 1
+            Dim epr As TEpreuveTrophée = Trophée.Epreuves(i)
+            gvClass.Columns.AddVisible("Epr" & i, If(Trim(epr.nomPub) <> "", epr.nomPub, epr.Nom)).VisibleIndex = gcolClassNbParticipations.VisibleIndex
+        Next
     End Sub
 
+    ''' <summary>
+    ''' Fills the list with the recent trophy files kept in the settings, most recent first.
+    ''' </summary>
     Private Sub GetFichiersRécents(lstFichiersRécents As List(Of String))
-        ' TODO issue 5
+        lstFichiersRécents.AddRange(My.Settings.FichiersRécents.Split({"|"c}, StringSplitOptions.RemoveEmptyEntries))
     End Sub
 
+    ''' <summary>
+    ''' Puts the file first in the recent files, once; the six that the menu shows are kept.
+    ''' </summary>
     Private Sub MajFichiersRécents(fichier As String)
-        ' TODO issue 5
+        Dim lstFichiersRécents As New List(Of String)
+        GetFichiersRécents(lstFichiersRécents)
+        lstFichiersRécents.Remove(fichier)
+        lstFichiersRécents.Insert(0, fichier)
+        My.Settings.FichiersRécents = String.Join("|", lstFichiersRécents.Take(6))
     End Sub
 
+    ''' <summary>
+    ''' Asks whether unsaved changes are saved; Cancel, or a save that fails, keeps the trophy open
+    ''' and returns False. Otherwise empties the screen and the trophy and returns True.
+    ''' </summary>
     Private Function FermerTrophéeOuvert() As Boolean
-        ' TODO issue 5
+        If ModVariablesTrophées.TrophéeModifié Then
+            Select Case MsgBox(ModCommun.ChargerChaîne(2100), MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question)
+                Case MsgBoxResult.Yes : If Not Enregistrer() Then Return False
+                Case MsgBoxResult.Cancel : Return False
+            End Select
+        End If
+
+        Trophée = New TTrophée("")
+        pnlEpreuves.Controls.Clear()
+        DTEpreuves.Clear()
+        DTClass.Clear()
+        InitDataSetColonnesEpreuves()
+        InitAffichageColonnesGrilleClassement()
+        lbHeaderText.Caption = ""
+        TrophéeOuvert = False
+        ModVariablesTrophées.TrophéeModifié = False
+        MajAffichagePrincipal()
+        Return True
     End Function
 
+    ''' <summary>
+    ''' Refills the lists of the rules page that come from the races, each showing the trophy's own
+    ''' choice: the merge keys (those of eCléFusionIndividus in their order, then the personal infos
+    ''' common to all races, for "autre"), the origin of the races' own points (the results, or a
+    ''' common personal info) and the courses offered in the points grid.
+    ''' </summary>
     Private Sub MajCboListeClésFusion()
-        ' TODO issue 6
+        Dim infosPerso As String() = Trophée.InfosPersoCommunes.Select(Function(ip) ip.nom).ToArray
+        With cboCléFusionIndividus.Properties.Items
+            .Clear()
+            .AddRange({ModCommun.ChargerChaîne(1020), ModCommun.ChargerChaîne(2200), ModCommun.ChargerChaîne(166), ModCommun.ChargerChaîne(2201)})
+            .AddRange(infosPerso)
+            cboCléFusionIndividus.EditValue = If(Trophée.cléFusionIndividus = eCléFusionIndividus.autre, Trophée.infoPersoCléFusion, .Item(Trophée.cléFusionIndividus))
+        End With
+        With cboInfoPoints.Properties.Items
+            .Clear()
+            .Add(ModCommun.ChargerChaîne(2202))
+            .AddRange(infosPerso)
+            cboInfoPoints.EditValue = If(Trophée.optionDonnéePourPointsDesEpreuves = "", .Item(0), Trophée.optionDonnéePourPointsDesEpreuves)
+        End With
+        edrParcours.Items.Clear()
+        edrParcours.Items.AddRange(Trophée.Epreuves.SelectMany(Function(epr) epr.courses).Distinct.ToArray)
+    End Sub
+
+    ''' <summary>
+    ''' Each race file becomes a race of the trophy, with its card and its row of the points grid.
+    ''' </summary>
+    Friend Sub AjouterEpreuves(fichiers As String())
+        For Each fichier As String In fichiers
+            Dim epr As New TEpreuveTrophée(fichier)
+            Trophée.Epreuves.Add(epr)
+            NvControleEpreuve(epr)
+        Next
+        MajCboListeClésFusion()
+        TrophéeModifié()
+    End Sub
+
+    Private Sub BtnNvEpreuve_Click(sender As Object, e As EventArgs) Handles btnNvEpreuve.Click
+        Dim fDlgOpen As New OpenFileDialog
+        With fDlgOpen
+            .Filter = ModCommun.ChargerChaîne(2300) & " (*.clax)|*.clax"
+            .Multiselect = True
+            If .ShowDialog() = DialogResult.OK Then AjouterEpreuves(.FileNames)
+        End With
     End Sub
 
     Private Sub AEpreuve_Suppression(sender As Object, e As EventArgs)
-        ' TODO issue 6
+        Dim ctlÉpreuve As CtlEtapeTrophée = sender
+        Trophée.Epreuves.Remove(ctlÉpreuve.Epreuve)
+        DTEpreuves.Rows.Remove(ctlÉpreuve.Epreuve.row)
+        pnlEpreuves.Controls.Remove(ctlÉpreuve)
+        ctlÉpreuve.Dispose()
+        MajCboListeClésFusion()
+        TrophéeModifié()
     End Sub
 
+    ''' <summary>
+    ''' Takes another race file for the race, reads it again and shows its path and name on its card
+    ''' and in its grid row.
+    ''' </summary>
     Private Sub AEpreuve_ModifChemin(sender As Object, e As EventArgs)
-        ' TODO issue 6
+        Dim ctlÉpreuve As CtlEtapeTrophée = sender
+        Dim epr As TEpreuveTrophée = ctlÉpreuve.Epreuve
+        Dim fDlgOpen As New OpenFileDialog
+        With fDlgOpen
+            .Filter = ModCommun.ChargerChaîne(2300) & " (*.clax)|*.clax"
+            .FileName = epr.chemin
+            If .ShowDialog() <> DialogResult.OK Then Exit Sub
+            epr.chemin = .FileName
+        End With
+        epr.InitDonnées()
+        ctlÉpreuve.lblChemin.Text = epr.chemin
+        If epr.nomPub = "" Then ctlÉpreuve.lblNomEpreuve.Text = epr.Nom
+        epr.row(colEpreuve) = epr.Nom
+        MajCboListeClésFusion()
+        TrophéeModifié()
     End Sub
 
+    ''' <summary>
+    ''' A merge key chosen in the combo goes to the trophy: the first items follow
+    ''' eCléFusionIndividus, the others are personal infos ("autre").
+    ''' </summary>
+    Private Sub CboCléFusionIndividus_EditValueChanged(sender As Object, e As EventArgs) Handles cboCléFusionIndividus.EditValueChanged
+        Dim i As Integer = cboCléFusionIndividus.Properties.Items.IndexOf(cboCléFusionIndividus.EditValue)
+        If mChargementTrophéeEnCours OrElse i < 0 Then Exit Sub
+        Trophée.cléFusionIndividus = If(i <= eCléFusionIndividus.numUCI, CType(i, eCléFusionIndividus), eCléFusionIndividus.autre)
+        Trophée.infoPersoCléFusion = If(i <= eCléFusionIndividus.numUCI, "", CStr(cboCléFusionIndividus.EditValue))
+        ModRoutinesTrophées.NotifModif()
+    End Sub
+
+    ''' <summary>
+    ''' The first item takes the points from the races' results; another names the personal info
+    ''' that holds them.
+    ''' </summary>
+    Private Sub CboInfoPoints_EditValueChanged(sender As Object, e As EventArgs) Handles cboInfoPoints.EditValueChanged
+        Dim i As Integer = cboInfoPoints.Properties.Items.IndexOf(cboInfoPoints.EditValue)
+        If mChargementTrophéeEnCours OrElse i < 0 Then Exit Sub
+        Trophée.optionDonnéePourPointsDesEpreuves = If(i = 0, "", CStr(cboInfoPoints.EditValue))
+        ModRoutinesTrophées.NotifModif()
+    End Sub
+
+    ''' <summary>
+    ''' Calculates and shows the standing, then rewrites the exported race file, keeping the rest of
+    ''' its content when it exists; without an exported file yet, asks where to write it.
+    ''' </summary>
     Private Sub CalculerClassementEtRégénérerFichierClax()
-        ' TODO issue 7
+        CalculTrophée()
+        AffichageClassement()
+        Dim nomFichier As String = Trophée.cheminFichierClaxGénéré
+        If nomFichier = "" Then nomFichier = ChoisirFichierClax()
+        If nomFichier <> "" Then GénérerFichierClax(nomFichier, FichierExiste(nomFichier))
     End Sub
 
 #End Region

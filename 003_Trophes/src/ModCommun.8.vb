@@ -71,12 +71,12 @@ Partial Public Module ModCommun
     End Class
 
     ''' <summary>
-    ''' Escape cancels the dialog and is not passed on (False); any other key goes on to the base
-    ''' handler (True).
+    ''' Escape closes the dialog (a modal one returns Cancel) and is not passed on (False); any
+    ''' other key goes on to the base handler (True).
     ''' </summary>
     Public Function ProcessCmdKeyPourEchapSurDialog(dialogue As Form, ByRef msg As System.Windows.Forms.Message, keyData As Keys) As Boolean
         If keyData <> Keys.Escape Then Return True
-        dialogue.DialogResult = DialogResult.Cancel
+        dialogue.Close()
         Return False
     End Function
 

@@ -62,6 +62,17 @@ Namespace My
                 Me("MD") = value
             End Set
         End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(),
+         Global.System.Configuration.DefaultSettingValueAttribute("")>
+        Public Property FichiersRécents() As String
+            Get
+                Return CType(Me("FichiersRécents"), String)
+            End Get
+            Set(value As String)
+                Me("FichiersRécents") = value
+            End Set
+        End Property
     End Class
 End Namespace
 

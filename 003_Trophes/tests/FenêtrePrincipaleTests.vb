@@ -1,0 +1,61 @@
+Imports System.Threading
+Imports DevExpress.XtraBars.Docking2010
+
+' The main window as the program runs it: the My.Forms default instance of FrmMainTrophées,
+' loaded without being shown.
+Public Class FenêtrePrincipaleTests
+
+    ' Holds what background work hands back to the window's thread. The licence check's verdict
+    ' (without a licence: string 2025, then the program exits) is kept here, never delivered.
+    Private NotInheritable Class RetoursRetenus
+        Inherits SynchronizationContext
+        Public ReadOnly Retours As New Concurrent.BlockingCollection(Of SendOrPostCallback)
+        Public Overrides Sub Post(d As SendOrPostCallback, state As Object)
+            Retours.Add(d)
+        End Sub
+    End Class
+
+    Private Shared Function Bouton(f As Global.Trophées.FrmMainTrophées, tag As String) As WindowsUIButton
+        Return f.ButtonPanel.Buttons.OfType(Of WindowsUIButton).First(Function(b) CStr(b.Tag) = tag)
+    End Function
+
+    <Fact>
+    Public Sub AuDémarrageLaFenêtreEstEnFrançaisEtSansTrophée()
+        Dim f = Global.Trophées.My.MyProject.Forms.FrmMainTrophées
+        Dim précédent = SynchronizationContext.Current
+        Dim retenus As New RetoursRetenus
+        SynchronizationContext.SetSynchronizationContext(retenus)
+        Try
+            Dim h = f.Handle ' loads the window as showing it would
+
+            Assert.Equal("Trophées", f.Text)
+            Assert.Equal({"Fichier", "Nouveau", "Ouvrir", "Enregistrer", "Enregistrer sous", "Fermer"},
+                         {f.btnFichier.Caption, f.btnNouveau.Caption, f.btnOuvrir.Caption, f.btnEnregistrer.Caption, f.btnEnregistrerSous.Caption, f.btnFermer.Caption})
+            Assert.Equal({"Ouvrir", "Épreuves", "Règles", "Classement"}, {"O", "E", "R", "C"}.Select(Function(t) Bouton(f, t).Caption))
+            ' Without an open trophy, only New and Open are offered.
+            Assert.True(Bouton(f, "O").Enabled AndAlso f.btnNouveau.Enabled AndAlso f.btnOuvrir.Enabled)
+            Assert.False(Bouton(f, "R").Enabled OrElse f.btnEnregistrerSous.Enabled OrElse f.btnFermer.Enabled OrElse f.NavigationFrame.Enabled)
+            ' The licence check ran and found no pro licence.
+            Assert.True(retenus.Retours.TryTake(Nothing, 30000))
+            Assert.NotEqual(Global.Trophées.ModCommun.ePackage.pro, Global.Trophées.ModLicence.PackCourant)
+        Finally
+            SynchronizationContext.SetSynchronizationContext(précédent)
+            f.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub LesBoutonsDePageAffichentLeurPage()
+        Dim f = Global.Trophées.My.MyProject.Forms.FrmMainTrophées
+        Try
+            Dim pages = New Dictionary(Of String, Control) From {{"R", f.NavPageRègles}, {"C", f.NavPageClassement}, {"E", f.NavPageEpreuves}}
+            For Each t In pages.Keys
+                Bouton(f, t).Checked = True
+                Assert.Same(pages(t), f.NavigationFrame.SelectedPage)
+            Next
+        Finally
+            f.Dispose()
+        End Try
+    End Sub
+
+End Class
