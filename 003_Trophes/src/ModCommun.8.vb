@@ -71,7 +71,7 @@ Partial Public Module ModCommun
     End Class
 
     ''' <summary>
-    ''' Escape closes the dialog (a modal one returns Cancel) and is not passed on (False); any
+    ''' Escape closes the dialog (a modal one returns Cancel) without the base handler (False); any
     ''' other key goes on to the base handler (True).
     ''' </summary>
     Public Function ProcessCmdKeyPourEchapSurDialog(dialogue As Form, ByRef msg As System.Windows.Forms.Message, keyData As Keys) As Boolean

@@ -5,30 +5,20 @@ Imports System.Threading
 Imports Trophées
 
 ' The standing (issue 7): calculation and display, export to .clax, the potential duplicates.
-' Each test runs on its own UI thread, with its own default instance of the main window; the
-' licence check that the window starts answers into a queue that nobody reads, so the
-' Application.DoEvents of the calculation never delivers it. Merging by name always asks whether to
-' search duplicates (a message box), so the calculations here merge by licence or by bib.
+' Each test runs on its own UI thread, with its own default instance of the main window, whose
+' window (and so the licence check that its loading starts) is never created. Merging by name
+' always asks whether to search duplicates (a message box), so the calculations here merge by
+' licence or by bib, and the duplicates dialog is driven shown modeless.
 Public Class ClassementTests
 
-    Private Shared ReadOnly Dossier As String = Path.Combine(Path.GetTempPath(), "TrophéesClassement")
-
-    Private Class FileNonLue
-        Inherits SynchronizationContext
-        Public Overrides Sub Post(d As SendOrPostCallback, state As Object)
-        End Sub
-    End Class
+    Private Shared ReadOnly Dossier As String = Path.Combine(Path.GetTempPath(), "tph7_" & Guid.NewGuid.ToString("N"))
 
     ''' Runs the test on a new UI thread; a dialog left open fails it after a minute instead of blocking.
     Private Shared Sub SurSonFil(corps As Action(Of FrmMainTrophées))
         Dim erreur As ExceptionDispatchInfo = Nothing
         Dim fil As New Thread(Sub()
-                                  SynchronizationContext.SetSynchronizationContext(New FileNonLue)
                                   Dim f = Global.Trophées.My.MyProject.Forms.FrmMainTrophées
                                   Try
-                                      Console.WriteLine("DBG ctx before " & SynchronizationContext.Current.GetType.Name)
-                                      Dim h = f.Handle
-                                      Console.WriteLine("DBG ctx after " & SynchronizationContext.Current.GetType.Name)
                                       corps(f)
                                   Catch ex As Exception
                                       erreur = ExceptionDispatchInfo.Capture(ex)
@@ -38,11 +28,6 @@ Public Class ClassementTests
                               End Sub) With {.IsBackground = True}
         fil.SetApartmentState(ApartmentState.STA)
         fil.Start()
-        If Not fil.Join(20000) Then
-            For Each fo As Form In Application.OpenForms
-                Console.WriteLine("DBG " & fo.GetType.FullName & " / " & String.Join(" ; ", fo.GetType.GetFields(BindingFlags.NonPublic Or BindingFlags.Instance).Select(Function(x) x.Name & "=" & Convert.ToString(x.GetValue(fo)))))
-            Next
-        End If
         Assert.True(fil.Join(60000), "un dialogue est resté ouvert")
         If erreur IsNot Nothing Then erreur.Throw()
     End Sub
