@@ -392,6 +392,8 @@ Partial Public Class FrmMainTrophées
             Dim epr As TEpreuveTrophée = Trophée.Epreuves(i)
             gvClass.Columns.AddVisible("Epr" & i, If(Trim(epr.nomPub) <> "", epr.nomPub, epr.Nom)).VisibleIndex = gcolClassNbParticipations.VisibleIndex
         Next
+        ' The total column shows the sum of times in that mode.
+        gcolClassTotal.FieldName = If(Trophée.optionSommeTemps, colClassSommeTemps.ColumnName, colClassTotal.ColumnName)
     End Sub
 
     ''' <summary>

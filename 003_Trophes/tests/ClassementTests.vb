@@ -89,6 +89,16 @@ Public Class ClassementTests
                   End Sub)
     End Sub
 
+    <Fact>
+    Public Sub EnSommeDesTempsLaColonneTotalAfficheLaSomme()
+        SurSonFil(Sub(f)
+                      TroisCourses().optionSommeTemps = True
+                      Cliquer(f.btnMajClassement)
+                      Dim ligne = Enumerable.Range(0, f.gvClass.DataRowCount).Single(Function(h) f.gvClass.GetRowCellValue(h, f.gcolClassNomPrénom).ToString = "DUPONT Jean")
+                      Assert.Equal("02h01'00", f.gvClass.GetRowCellValue(ligne, f.gcolClassTotal).ToString)
+                  End Sub)
+    End Sub
+
     <Theory>
     <InlineData("meilleurs", "DUPONT Jean=20;DURAND Paul=13;MARTIN Anne=12")>
     <InlineData("minimum", "DUPONT Jean=26;MARTIN Anne=12")>
