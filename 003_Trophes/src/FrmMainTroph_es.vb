@@ -432,6 +432,7 @@ Partial Public Class FrmMainTrophées
         DTClass.Clear()
         InitDataSetColonnesEpreuves()
         InitAffichageColonnesGrilleClassement()
+        MajCboListeClésFusion()
         lbHeaderText.Caption = ""
         TrophéeOuvert = False
         ModVariablesTrophées.TrophéeModifié = False
