@@ -1,7 +1,4 @@
 Imports System.IO
-Imports System.Reflection
-Imports System.Runtime.ExceptionServices
-Imports System.Threading
 Imports Trophées
 
 ' The standing (issue 7): calculation and display, export to .clax, the potential duplicates.
@@ -12,30 +9,6 @@ Imports Trophées
 Public Class ClassementTests
 
     Private Shared ReadOnly Dossier As String = Path.Combine(Path.GetTempPath(), "tph7_" & Guid.NewGuid.ToString("N"))
-
-    ''' Runs the test on a new UI thread; a dialog left open fails it after a minute instead of blocking.
-    Private Shared Sub SurSonFil(corps As Action(Of FrmMainTrophées))
-        Dim erreur As ExceptionDispatchInfo = Nothing
-        Dim fil As New Thread(Sub()
-                                  Dim f = Global.Trophées.My.MyProject.Forms.FrmMainTrophées
-                                  Try
-                                      corps(f)
-                                  Catch ex As Exception
-                                      erreur = ExceptionDispatchInfo.Capture(ex)
-                                  Finally
-                                      f.Dispose()
-                                  End Try
-                              End Sub) With {.IsBackground = True}
-        fil.SetApartmentState(ApartmentState.STA)
-        fil.Start()
-        Assert.True(fil.Join(60000), "un dialogue est resté ouvert")
-        If erreur IsNot Nothing Then erreur.Throw()
-    End Sub
-
-    ''' Clicks a button of the main window, which the tests don't show.
-    Private Shared Sub Cliquer(b As Control)
-        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(b, {EventArgs.Empty})
-    End Sub
 
     ''' Writes a race file; each runner is "bib|name|licence" or "bib|name|licence|tr", in finishing order.
     Private Shared Function Course(nom As String, ParamArray coureurs() As String) As String
@@ -78,7 +51,7 @@ Public Class ClassementTests
 
     <Fact>
     Public Sub LeBoutonCalculeEtAfficheLeClassement()
-        SurSonFil(Sub(f)
+        SurUnFilNeuf(Sub(f)
                       TroisCourses()
                       Cliquer(f.btnMajClassement)
                       Assert.Equal({"1|DUPONT Jean|10 (1)|10 (1)|6 (2)|3|0|26",
@@ -91,7 +64,7 @@ Public Class ClassementTests
 
     <Fact>
     Public Sub EnSommeDesTempsLaColonneTotalAfficheLaSomme()
-        SurSonFil(Sub(f)
+        SurUnFilNeuf(Sub(f)
                       TroisCourses().optionSommeTemps = True
                       Cliquer(f.btnMajClassement)
                       Dim ligne = Enumerable.Range(0, f.gvClass.DataRowCount).Single(Function(h) f.gvClass.GetRowCellValue(h, f.gcolClassNomPrénom).ToString = "DUPONT Jean")
@@ -104,7 +77,7 @@ Public Class ClassementTests
     <InlineData("minimum", "DUPONT Jean=26;MARTIN Anne=12")>
     <InlineData("fidélité", "DUPONT Jean=32;DURAND Paul=17;MARTIN Anne=16")>
     Public Sub LesRèglesChangentLesTotaux(règle As String, attendu As String)
-        SurSonFil(Sub(f)
+        SurUnFilNeuf(Sub(f)
                       With TroisCourses()
                           Select Case règle
                               Case "meilleurs" : .optionGarderMeilleursRésultats = True : .optionNbMeilleursRésultats = 2
@@ -119,7 +92,7 @@ Public Class ClassementTests
 
     <Fact>
     Public Sub LaFusionParDossardSuitLesDossardsPasLesNoms()
-        SurSonFil(Sub(f)
+        SurUnFilNeuf(Sub(f)
                       NvTrophée(eCléFusionIndividus.dossard,
                                 Course("D1", "1|DUPONT Jean|", "2|MARTIN Anne|"),
                                 Course("D2", "1|DUPONT J.|", "5|MARTIN Anne|"))
@@ -131,7 +104,7 @@ Public Class ClassementTests
 
     <Fact>
     Public Sub LeFichierClaxRégénéréSeRelitCommeUneEpreuve()
-        SurSonFil(Sub(f)
+        SurUnFilNeuf(Sub(f)
                       Dim export = Path.Combine(Dossier, "export.clax")
                       File.Delete(export)
                       Dim t = TroisCourses()
@@ -151,7 +124,7 @@ Public Class ClassementTests
 
     <Fact>
     Public Sub LesDoublonsEliminésRestentDansLeTrophée()
-        SurSonFil(Sub(f)
+        SurUnFilNeuf(Sub(f)
                       Trophée = New TTrophée("Test")
                       Using d As New FrmDoublonsTrophées
                           d.DTDoublons.Rows.Add("DUPONT Jean", "DUPOND Jean", "A", "B")

@@ -1,6 +1,4 @@
 Imports System.IO
-Imports System.Reflection
-Imports System.Threading
 Imports Trophées
 
 ' Races and rules: adding races, the race cards, the rules page, through the main form's own
@@ -11,24 +9,6 @@ Public Class EpreuvesEtRèglesTests
 
     Private ReadOnly dossier As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "tph6_" & Guid.NewGuid.ToString("N"))).FullName
 
-    Private Shared Sub SurUnFilNeuf(action As Action(Of FrmMainTrophées))
-        Dim erreur As Exception = Nothing
-        Dim fil As New Thread(Sub()
-                                  Try
-                                      SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
-                                      Trophée = New TTrophée("")
-                                      TrophéeModifié = False
-                                      action(Global.Trophées.My.MyProject.Forms.FrmMainTrophées)
-                                  Catch ex As Exception
-                                      erreur = ex
-                                  End Try
-                              End Sub) With {.IsBackground = True}
-        fil.SetApartmentState(ApartmentState.STA)
-        fil.Start()
-        Assert.True(fil.Join(60000), "blocked")
-        If erreur IsNot Nothing Then Throw New Exception(erreur.ToString)
-    End Sub
-
     ''' A race file with one course and the given personal infos (IP), DUPONT Jean then MARTIN Anne.
     Private Function Course(nom As String, parcours As String, ParamArray infosPerso() As String) As String
         Dim chemin = Path.Combine(dossier, nom & ".clax")
@@ -38,11 +18,6 @@ Public Class EpreuvesEtRèglesTests
             "<Resultats><R d=""1"" t=""00h40'00,000""/><R d=""2"" t=""00h41'00,000""/></Resultats></Etape></Etapes></Epreuve>")
         Return chemin
     End Function
-
-    ''' A button of a card, clicked as the mouse does (the card shows its buttons on hover only).
-    Private Shared Sub Cliquer(bouton As Button)
-        GetType(Button).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(bouton, {EventArgs.Empty})
-    End Sub
 
     Private Shared Function Cartes(f As FrmMainTrophées) As CtlEtapeTrophée()
         Return f.pnlEpreuves.Controls.Cast(Of CtlEtapeTrophée).OrderBy(Function(c) c.Top).ToArray

@@ -1,6 +1,5 @@
 Imports System.IO
 Imports System.Reflection
-Imports System.Threading
 Imports Trophées
 
 ' Trophy files: new, save, close, open, rename, recent files, through the main form's own
@@ -19,22 +18,6 @@ Public Class FichiersTrophéeTests
     Private Shared Function Appeler(f As FrmMainTrophées, nom As String, ParamArray args() As Object) As Object
         Return GetType(FrmMainTrophées).GetMethod(nom, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, args)
     End Function
-
-    Private Shared Sub SurUnFilNeuf(action As Action(Of FrmMainTrophées))
-        Dim erreur As Exception = Nothing
-        Dim fil As New Thread(Sub()
-                                  Try
-                                      TrophéeOuvert = False : TrophéeModifié = False
-                                      action(Global.Trophées.My.MyProject.Forms.FrmMainTrophées)
-                                  Catch ex As Exception
-                                      erreur = ex
-                                  End Try
-                              End Sub) With {.IsBackground = True}
-        fil.SetApartmentState(ApartmentState.STA)
-        fil.Start()
-        Assert.True(fil.Join(60000), "blocked")
-        If erreur IsNot Nothing Then Throw New Exception(erreur.ToString)
-    End Sub
 
     ''' Answers the program's next question (its MsgBox) as a user would, with the given button.
     Private Shared Sub Répondre(réponse As DialogResult)
