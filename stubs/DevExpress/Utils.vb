@@ -111,6 +111,40 @@ Namespace DevExpress.Utils
         End Sub
     End Class
 
+    ' Not a DevExpress type: the stand-in's collection that tells its owner when it changes.
+    Public Class NotifyingCollection(Of T)
+        Inherits System.Collections.ObjectModel.Collection(Of T)
+        Private ReadOnly _changed As Action
+        Public Sub New(Optional changed As Action = Nothing)
+            _changed = changed
+        End Sub
+        Public Sub AddRange(values As T())
+            For Each i In values
+                Items.Add(i)
+            Next
+            Changed()
+        End Sub
+        Protected Overrides Sub InsertItem(index As Integer, item As T)
+            MyBase.InsertItem(index, item)
+            Changed()
+        End Sub
+        Protected Overrides Sub SetItem(index As Integer, item As T)
+            MyBase.SetItem(index, item)
+            Changed()
+        End Sub
+        Protected Overrides Sub RemoveItem(index As Integer)
+            MyBase.RemoveItem(index)
+            Changed()
+        End Sub
+        Protected Overrides Sub ClearItems()
+            MyBase.ClearItems()
+            Changed()
+        End Sub
+        Protected Overridable Sub Changed()
+            If _changed IsNot Nothing Then _changed()
+        End Sub
+    End Class
+
 End Namespace
 
 Namespace DevExpress.Utils.Animation

@@ -52,28 +52,9 @@ Namespace DevExpress.XtraBars.Docking2010
     Public Delegate Sub ButtonEventHandler(sender As Object, e As ButtonEventArgs)
 
     Public Class WindowsUIButtonCollection
-        Inherits Collection(Of IBaseButton)
-        Private ReadOnly _panel As WindowsUIButtonPanel
+        Inherits DevExpress.Utils.NotifyingCollection(Of IBaseButton)
         Friend Sub New(panel As WindowsUIButtonPanel)
-            _panel = panel
-        End Sub
-        Public Sub AddRange(buttons As IBaseButton())
-            For Each b In buttons
-                Items.Add(b)
-            Next
-            _panel.Rebuild()
-        End Sub
-        Protected Overrides Sub InsertItem(index As Integer, item As IBaseButton)
-            MyBase.InsertItem(index, item)
-            _panel.Rebuild()
-        End Sub
-        Protected Overrides Sub RemoveItem(index As Integer)
-            MyBase.RemoveItem(index)
-            _panel.Rebuild()
-        End Sub
-        Protected Overrides Sub ClearItems()
-            MyBase.ClearItems()
-            _panel.Rebuild()
+            MyBase.New(AddressOf panel.Rebuild)
         End Sub
     End Class
 

@@ -20,12 +20,7 @@ Namespace DevExpress.XtraBars.Ribbon
     End Class
 
     Public Class RibbonPageGroupCollection
-        Inherits Collection(Of RibbonPageGroup)
-        Public Sub AddRange(groups As RibbonPageGroup())
-            For Each g In groups
-                Add(g)
-            Next
-        End Sub
+        Inherits DevExpress.Utils.NotifyingCollection(Of RibbonPageGroup)
     End Class
 
     Public Class RibbonPage

@@ -222,52 +222,22 @@ Namespace DevExpress.XtraBars
         Public ReadOnly Property BeginGroup As Boolean
     End Class
 
-    ' A collection that tells its owner when it changes.
-    Public Class NotifyingCollection(Of T)
-        Inherits Collection(Of T)
-        Private ReadOnly _changed As Action
-        Friend Sub New(changed As Action)
-            _changed = changed
-        End Sub
-        Public Sub AddRange(values As T())
-            For Each i In values
-                Items.Add(i)
-            Next
-            Changed()
-        End Sub
-        Protected Overrides Sub InsertItem(index As Integer, item As T)
-            MyBase.InsertItem(index, item)
-            Changed()
-        End Sub
-        Protected Overrides Sub RemoveItem(index As Integer)
-            MyBase.RemoveItem(index)
-            Changed()
-        End Sub
-        Protected Overrides Sub ClearItems()
-            MyBase.ClearItems()
-            Changed()
-        End Sub
-        Protected Overridable Sub Changed()
-            If _changed IsNot Nothing Then _changed()
-        End Sub
-    End Class
-
     Public Class LinksInfo
-        Inherits NotifyingCollection(Of LinkPersistInfo)
+        Inherits DevExpress.Utils.NotifyingCollection(Of LinkPersistInfo)
         Friend Sub New(changed As Action)
             MyBase.New(changed)
         End Sub
     End Class
 
     Public Class BarItemLinkCollection
-        Inherits NotifyingCollection(Of BarItem)
+        Inherits DevExpress.Utils.NotifyingCollection(Of BarItem)
         Friend Sub New(changed As Action)
             MyBase.New(changed)
         End Sub
     End Class
 
     Public Class BarItems
-        Inherits NotifyingCollection(Of BarItem)
+        Inherits DevExpress.Utils.NotifyingCollection(Of BarItem)
         Private ReadOnly _manager As BarManager
         Friend Sub New(manager As BarManager)
             MyBase.New(Nothing)

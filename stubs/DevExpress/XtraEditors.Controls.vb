@@ -58,13 +58,7 @@ Namespace DevExpress.XtraEditors.Controls
     End Class
 
     Public Class EditorButtonCollection
-        Inherits System.Collections.ObjectModel.Collection(Of EditorButton)
-
-        Public Sub AddRange(buttons As EditorButton())
-            For Each b In buttons
-                Add(b)
-            Next
-        End Sub
+        Inherits DevExpress.Utils.NotifyingCollection(Of EditorButton)
     End Class
 
     Public Class InvalidValueExceptionEventArgs

@@ -69,39 +69,10 @@ Namespace DevExpress.XtraEditors.Repository
 
     ''' Items of a combo box; each change is shown by the owner editor.
     Public Class ComboBoxItemCollection
-        Inherits System.Collections.ObjectModel.Collection(Of Object)
-
-        Private ReadOnly fChanged As Action
+        Inherits DevExpress.Utils.NotifyingCollection(Of Object)
 
         Public Sub New(changed As Action)
-            fChanged = changed
-        End Sub
-
-        Public Sub AddRange(values As Object())
-            For Each o In values
-                Items.Add(o)
-            Next
-            fChanged()
-        End Sub
-
-        Protected Overrides Sub InsertItem(index As Integer, item As Object)
-            MyBase.InsertItem(index, item)
-            fChanged()
-        End Sub
-
-        Protected Overrides Sub SetItem(index As Integer, item As Object)
-            MyBase.SetItem(index, item)
-            fChanged()
-        End Sub
-
-        Protected Overrides Sub RemoveItem(index As Integer)
-            MyBase.RemoveItem(index)
-            fChanged()
-        End Sub
-
-        Protected Overrides Sub ClearItems()
-            MyBase.ClearItems()
-            fChanged()
+            MyBase.New(changed)
         End Sub
     End Class
 

@@ -156,13 +156,7 @@ Namespace DevExpress.XtraGrid
     End Class
 
     Public Class RepositoryItemCollection
-        Inherits System.Collections.ObjectModel.Collection(Of RepositoryItem)
-
-        Public Sub AddRange(items As RepositoryItem())
-            For Each i In items
-                Add(i)
-            Next
-        End Sub
+        Inherits DevExpress.Utils.NotifyingCollection(Of RepositoryItem)
     End Class
 
     Public Class ViewRepositoryCollection
@@ -195,13 +189,7 @@ Namespace DevExpress.XtraGrid
     End Class
 
     Public Class GridGroupSummaryItemCollection
-        Inherits System.Collections.ObjectModel.Collection(Of GridSummaryItem)
-
-        Public Sub AddRange(items As GridSummaryItem())
-            For Each i In items
-                Add(i)
-            Next
-        End Sub
+        Inherits DevExpress.Utils.NotifyingCollection(Of GridSummaryItem)
     End Class
 
 End Namespace
