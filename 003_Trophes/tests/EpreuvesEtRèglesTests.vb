@@ -73,9 +73,12 @@ Public Class EpreuvesEtRèglesTests
                          Dim h = f.Handle
                          Trophée.cléFusionIndividus = eCléFusionIndividus.autre
                          Trophée.infoPersoCléFusion = "Club2"
-                         f.AjouterEpreuves({Course("Course A", "10km", "Taille", "Club2"), Course("Course B", "5km", "Club2")})
+                         f.AjouterEpreuves({Course("Course A", "10km", "Taille", "Club2")})
+                         f.AjouterEpreuves({Course("Course B", "5km", "Club2")})
                          Assert.Equal({"Nom Prénom", "Dossard", "Licence", "N° UCI", "Club2"}, f.cboCléFusionIndividus.Properties.Items.Cast(Of String))
                          Assert.Equal("Club2", f.cboCléFusionIndividus.EditValue)
+                         ' Refilled with the same value, each combo still shows it.
+                         Assert.Equal({"Club2", "Points des résultats"}, {f.cboCléFusionIndividus.Text, f.cboInfoPoints.Text})
 
                          f.cboCléFusionIndividus.EditValue = "Dossard"
                          Assert.Equal(eCléFusionIndividus.dossard, Trophée.cléFusionIndividus)

@@ -1,8 +1,9 @@
 Imports System.Threading
 Imports DevExpress.XtraBars.Docking2010
+Imports Trophées
 
 ' The main window as the program runs it: the My.Forms default instance of FrmMainTrophées,
-' loaded without being shown.
+' loaded without being shown, or shown with the licence check's verdict held.
 Public Class FenêtrePrincipaleTests
 
     ' Holds what background work hands back to the window's thread. The licence check's verdict
@@ -44,6 +45,38 @@ Public Class FenêtrePrincipaleTests
         End Try
     End Sub
 
+    ''' Renaming in the shown window, the licence check's verdict held: Escape keeps the name, Enter
+    ''' renames at once. The editor, hidden while it holds the focus, gives it on, so a later focus
+    ''' change neither renames the trophy opened since nor marks it modified.
+    <Fact>
+    Public Sub RenommerParEntréeOuÉchapPuisChangerDeFocus()
+        SurUnFilNeuf(Sub(f)
+                         SynchronizationContext.SetSynchronizationContext(New RetoursRetenus)
+                         f.Show()
+                         f.Activate()
+                         f.btnNouveau.PerformClick()
+                         Dim renommer = Sub(nom As String, touche As Keys)
+                                            Cliquer(f.lbNomTrophée)
+                                            Application.DoEvents()
+                                            f.edtSaisieNom.Controls(0).Text = nom ' its text box, as typed
+                                            For Each m In {"OnKeyDown", "OnKeyUp"}
+                                                GetType(Control).GetMethod(m, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f.edtSaisieNom, {New KeyEventArgs(touche)})
+                                            Next
+                                            Application.DoEvents()
+                                        End Sub
+                         renommer("Autre", Keys.Escape)
+                         Assert.Equal({"Nouveau trophée", "Nouveau trophée"}, {Trophée.Nom, f.lbNomTrophée.Text})
+                         renommer("Challenge 2027", Keys.Enter)
+                         Assert.Equal({"Challenge 2027", "Challenge 2027"}, {Trophée.Nom, f.lbNomTrophée.Text})
+
+                         Trophée = New TTrophée("")
+                         TrophéeModifié = False
+                         f.SelectNextControl(f.ActiveControl, True, True, True, True)
+                         Application.DoEvents()
+                         Assert.False(TrophéeModifié OrElse Trophée.Nom = "Challenge 2027")
+                     End Sub)
+    End Sub
+
     <Fact>
     Public Sub LesBoutonsDePageAffichentLeurPage()
         Dim f = Global.Trophées.My.MyProject.Forms.FrmMainTrophées
@@ -52,6 +85,12 @@ Public Class FenêtrePrincipaleTests
             For Each t In pages.Keys
                 Bouton(f, t).Checked = True
                 Assert.Same(pages(t), f.NavigationFrame.SelectedPage)
+            Next
+            ' The buttons shown follow MajAffichagePrincipal: on with an open trophy, off without.
+            For Each ouvert In {True, False}
+                TrophéeOuvert = ouvert
+                GetType(FrmMainTrophées).GetMethod("MajAffichagePrincipal", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, Nothing)
+                Assert.All(pages.Keys, Sub(t) Assert.Equal(ouvert, f.ButtonPanel.Controls.Cast(Of Control).First(Function(c) c.Tag Is Bouton(f, t)).Enabled))
             Next
         Finally
             f.Dispose()

@@ -10,6 +10,7 @@ Namespace DevExpress.XtraEditors.ButtonPanel
         Implements IBaseButton
         Private _caption As String = ""
         Private _checked As Boolean
+        Private _enabled As Boolean = True
         Friend Changed As Action(Of BaseButton, Boolean)   ' (button, Checked changed), set by the panel
 
         Public Property Tag As Object
@@ -17,7 +18,6 @@ Namespace DevExpress.XtraEditors.ButtonPanel
         Public Property GroupIndex As Integer = -1
         Public Property UseCaption As Boolean = True
         Public Property ToolTip As String = ""
-        Public Property Enabled As Boolean = True
         Public Property Visible As Boolean = True
 
         Public Property Caption As String
@@ -26,6 +26,16 @@ Namespace DevExpress.XtraEditors.ButtonPanel
             End Get
             Set(value As String)
                 _caption = If(value, "")
+                If Changed IsNot Nothing Then Changed(Me, False)
+            End Set
+        End Property
+
+        Public Property Enabled As Boolean
+            Get
+                Return _enabled
+            End Get
+            Set(value As Boolean)
+                _enabled = value
                 If Changed IsNot Nothing Then Changed(Me, False)
             End Set
         End Property

@@ -164,6 +164,14 @@ Namespace DevExpress.XtraEditors
         Protected Friend Overridable Sub OnPropertiesChanged()
         End Sub
 
+        ''' Hidden while it holds the focus, the editor gives it on at once, so its Leave comes now.
+        Protected Overrides Sub OnVisibleChanged(e As EventArgs)
+            MyBase.OnVisibleChanged(e)
+            If Visible OrElse Not ContainsFocus OrElse Parent Is Nothing Then Return
+            Dim conteneur = TryCast(Parent.GetContainerControl(), Control)
+            If conteneur IsNot Nothing Then conteneur.SelectNextControl(Me, True, True, True, True)
+        End Sub
+
         ''' When a Validating handler cancels, InvalidValue is raised and its ExceptionMode
         ''' applied: DisplayError shows the error text, NoAction keeps the value silently (both
         ''' keep the focus), Ignore restores the value held before the edit, ThrowException throws.
@@ -306,6 +314,12 @@ Namespace DevExpress.XtraEditors
         Protected Overrides Sub OnGotFocus(e As EventArgs)
             MyBase.OnGotFocus(e)
             fMaskBox.Focus()
+        End Sub
+
+        ''' Escape gives back the value held when the editor got the focus.
+        Protected Overrides Sub OnKeyDown(e As KeyEventArgs)
+            MyBase.OnKeyDown(e)
+            If e.KeyCode = Keys.Escape AndAlso Not e.Handled Then EditValue = fOldEditValue
         End Sub
 
         Protected Overrides Sub OnToolTipChanged()
@@ -521,29 +535,37 @@ Namespace DevExpress.XtraEditors
             End Get
         End Property
 
+        Private fRemplissage As Boolean
+
         Protected Overrides Function CreateMaskBox() As Control
             Dim cbo As New ComboBox
-            AddHandler cbo.SelectedIndexChanged, Sub(s, e) EditValue = cbo.Text
+            AddHandler cbo.SelectedIndexChanged, Sub(s, e) If Not fRemplissage Then EditValue = cbo.Text
             Return cbo
         End Function
 
+        ''' The list is refilled from Properties.Items; the edit value stays and is shown again.
         Protected Friend Overrides Sub OnPropertiesChanged()
             MyBase.OnPropertiesChanged()
             Dim cbo = TryCast(MaskBox, ComboBox)
             If cbo Is Nothing OrElse Properties Is Nothing Then Return
-            Dim texte As String = cbo.Text
-            cbo.BeginUpdate()
-            cbo.Items.Clear()
-            For Each o In Properties.Items
-                cbo.Items.Add(o)
-            Next
-            cbo.DropDownStyle = If(Properties.TextEditStyle = TextEditStyles.DisableTextEditor, ComboBoxStyle.DropDownList, ComboBoxStyle.DropDown)
-            cbo.EndUpdate()
-            If cbo.DropDownStyle = ComboBoxStyle.DropDownList Then
-                cbo.SelectedIndex = cbo.FindStringExact(texte)
-            ElseIf cbo.Text <> texte Then
-                cbo.Text = texte
-            End If
+            Dim texte As String = GetDisplayText(fEditValue)
+            fRemplissage = True
+            Try
+                cbo.BeginUpdate()
+                cbo.Items.Clear()
+                For Each o In Properties.Items
+                    cbo.Items.Add(o)
+                Next
+                cbo.DropDownStyle = If(Properties.TextEditStyle = TextEditStyles.DisableTextEditor, ComboBoxStyle.DropDownList, ComboBoxStyle.DropDown)
+                cbo.EndUpdate()
+                If cbo.DropDownStyle = ComboBoxStyle.DropDownList Then
+                    cbo.SelectedIndex = cbo.FindStringExact(texte)
+                ElseIf cbo.Text <> texte Then
+                    cbo.Text = texte
+                End If
+            Finally
+                fRemplissage = False
+            End Try
         End Sub
     End Class
 
