@@ -178,7 +178,7 @@ Public Class TempsBrutEdit
                     ' h 5 min 7 s 50 ms gives "9:05:07,050".
                     heure = d.Hour.ToString & ":" & IIf(d.Minute < 10, "0", "").ToString & d.Minute.ToString & ":" & IIf(d.Second < 10, "0", "").ToString & d.Second.ToString
                     If d.Millisecond > 0 Then
-                        heure &= "," & IIf(d.Millisecond < 10, "00", "").ToString & IIf(d.Millisecond < 100, "0", "").ToString & d.Millisecond.ToString
+                        heure &= "," & IIf(d.Millisecond < 10, "0", "").ToString & IIf(d.Millisecond < 100, "0", "").ToString & d.Millisecond.ToString
                     End If
 
                 Else
@@ -368,14 +368,13 @@ Public Class TempsBrutEdit
             If Not Properties.AvecSaisieJour Then
                 Dim t As String = Me.Temps
                 If t.Trim.Length > 0 Then
-                    ' Splitting on h, ', comma and ":" puts seconds in elts(2). With fewer
-                    ' parts the index throws, the Catch runs and the value counts as valid.
-                    ' Hours are not bounded here.
+                    ' Splitting on h, ', comma and ":" puts seconds in elts(2). Without seconds
+                    ' only the minutes are checked. Hours are not bounded here.
                     Dim elts() As String = t.Split(New Char() {CChar(TempsBrutHelper.cMasqueHeure), CChar(TempsBrutHelper.cMasqueMinute), CChar(TempsBrutHelper.cMasqueSeconde), ":"c})
                     Dim _heures, _minutes, _secondes As Integer
                     _heures = CInt(Val(elts(0)))
                     _minutes = CInt(Val(elts(1)))
-                    _secondes = CInt(Val(elts(2)))
+                    If elts.Length > 2 Then _secondes = CInt(Val(elts(2)))
 
                     If _minutes > 59 OrElse _secondes > 59 Then
                         Return True

@@ -79,8 +79,9 @@ Public Class CtlEtapeTrophée
 
     Private Sub CtlEtapeTrophée_Paint(sender As Object, e As PaintEventArgs) Handles Me.Paint
 
-        Dim img As Image = My.Resources.fichier_clax_32
-        e.Graphics.DrawImage(img, 17, 8, img.Width, img.Height)
+        Using img As Image = My.Resources.fichier_clax_32
+            e.Graphics.DrawImage(img, 17, 8, img.Width, img.Height)
+        End Using
 
     End Sub
 

@@ -154,12 +154,10 @@ Public Class CtlLinkEdit
                 EdtNumerique.Properties.IsFloatValue = AvecDécimales
                 EdtNumerique.Value = _valeurNumérique
 
-                ' ValeurInitiale is set only when the editor is first created, so every later
-                ' Escape restores this first value.
-                ValeurInitiale = _valeurNumérique
-
                 EdtNumerique.BringToFront()
             End If
+            ' Escape restores the value held when this edit began.
+            ValeurInitiale = EdtNumerique.Value
             EdtNumerique.Show()
             EdtNumerique.Focus()
         Else
@@ -173,14 +171,12 @@ Public Class CtlLinkEdit
 
                 EdtChaine.Text = _valeurTexte
 
-                ' As for the spinner, later edits reuse the box and keep this first value for
-                ' Escape.
-                ValeurInitiale = _valeurTexte
-
                 Me.Controls.Add(EdtChaine)
 
                 EdtChaine.BringToFront()
             End If
+            ' As for the spinner, Escape restores the text held when this edit began.
+            ValeurInitiale = EdtChaine.Text
             EdtChaine.Show()
             EdtChaine.Focus()
             EdtChaine.SelectAll()

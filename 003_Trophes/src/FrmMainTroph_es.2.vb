@@ -126,7 +126,8 @@ Partial Public Class FrmMainTrophées
 
     Private Sub ValiderNvNomTrophée()
         edtSaisieNom.Hide()
-        ' A blank name or no open trophy keeps the current name. The editor is still hidden.
+        lbNomTrophée.Show()
+        ' A blank name or no open trophy keeps the current name.
         If edtSaisieNom.Text.Trim.Length = 0 Then Exit Sub
         If (Trophée Is Nothing) = True Then Exit Sub
 
@@ -134,7 +135,6 @@ Partial Public Class FrmMainTrophées
 
         ' Format correct est appliqué dans "TrophéeModifié" appelé ci-dessous.
         lbNomTrophée.Text = edtSaisieNom.Text.Trim
-        lbNomTrophée.Show()
 
         TrophéeModifié()
 
@@ -142,7 +142,8 @@ Partial Public Class FrmMainTrophées
 
     Private Sub EdtSaisieNom_KeyUp(sender As Object, e As KeyEventArgs) Handles edtSaisieNom.KeyUp
         If e.KeyCode = Keys.Enter Then ValiderNvNomTrophée()
-        If e.KeyCode = Keys.Escape Then edtSaisieNom.Hide()
+        ' Escape gives the editor back the current name first, since hiding it raises Leave.
+        If e.KeyCode = Keys.Escape Then edtSaisieNom.Text = lbNomTrophée.Text : edtSaisieNom.Hide()
 
         ' Réafficher le nom de Trophée.
         ' Ok même lorsque l'on appuie "TAB" avant "ESCAPE"... Y'à pas de "Tabulation" dans la zone de saisie du nom.

@@ -110,7 +110,7 @@ Partial Public Class FrmMainTrophées
             grPoints.Width = NavPageRègles.ClientSize.Width - 2 * grPoints.Left
             grClass.Width = NavPageClassement.ClientSize.Width - 2 * grClass.Left
             pnlEpreuves.Width = NavPageEpreuves.ClientSize.Width - 2 * pnlEpreuves.Left
-            pnlEpreuves.Height = NavPageEpreuves.ClientSize.Height - (pnlEpreuves.Top - 30)
+            pnlEpreuves.Height = NavPageEpreuves.ClientSize.Height - (pnlEpreuves.Top + 30)
 
             NavigationFrame.SelectedPage = NavPageEpreuves
             MajAffichagePrincipal()
@@ -213,7 +213,7 @@ Partial Public Class FrmMainTrophées
             ' supprimer les contrôles existants
             pnlEpreuves.SuspendLayout()
             While pnlEpreuves.Controls.Count > 0
-                pnlEpreuves.Controls.RemoveAt(0)
+                pnlEpreuves.Controls(0).Dispose()
             End While
             pnlEpreuves.ResumeLayout()
             ' The table is emptied so that NvControleEpreuve adds exactly one row per épreuve.
@@ -261,6 +261,7 @@ Partial Public Class FrmMainTrophées
             chkOptBonusResExclus.Checked = (Trophée.optionBonusPourChaqueAutreRésultatExclu > 0)
             chkOptNbEpreuvesMin.Checked = (Trophée.optionEpreuvesMinParticipées OrElse Trophée.optionEpreuvesMinTerminées)
             optNbMinParticipations.Checked = (Trophée.optionEpreuvesMinParticipées OrElse Not Trophée.optionEpreuvesMinTerminées)
+            optNbMinFinies.Checked = Not optNbMinParticipations.Checked
             chkOptClassementParCat.Checked = Trophée.optionCalculSurRangsParCatégorie
             chkOptClassementParSérie.Checked = Trophée.optionCalculSurRangsParSérie
             chkOptBonus.Checked = Trophée.optionBonusFidélité

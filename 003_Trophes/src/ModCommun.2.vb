@@ -353,14 +353,14 @@ Partial Public Module ModCommun
             If TempsComplet Is Nothing Then TempsComplet = "00h00'00,000"
             ' The input is aligned on its minutes apostrophe, which sits at 1-based position 6 in
             ' the template. For example "34'56,7" has its apostrophe at 3, so it is written from
-            ' position 4 and gives "00h34'56,700".
+            ' position 4 and gives "00h34'56,700"; "1h23'45" is written from position 2.
             Dim lTempsComplet As Integer = 6
             Dim lTempsCopie As Integer = 12
             Dim position As Integer = 6
-            If temps.Chars(position - 1) <> "'"c Then position = temps.IndexOf("'") + 1
+            If Mid(temps, position, 1) <> "'" Then position = temps.IndexOf("'") + 1
             Dim posTempsComplet As Integer = lTempsComplet - position
             If posTempsComplet > 0 Then
-                Mid(TempsComplet, lTempsComplet - posTempsComplet + 1, lTempsCopie) = Mid(temps, 1, lTempsCopie)
+                Mid(TempsComplet, posTempsComplet + 1, lTempsCopie) = Mid(temps, 1, lTempsCopie)
             Else
                 ' An apostrophe further right than the template's means three hour digits. The
                 ' leading digit is dropped here and put back by the three-digit hour check below:
@@ -398,10 +398,9 @@ Partial Public Module ModCommun
                     Dim date1 As Date = GetDateDepuisChaineTemps(temps1, #1/1/1850#)
                     Dim date2 As Date = GetDateDepuisChaineTemps(temps2, #1/1/1850#)
                     Dim ts As TimeSpan = date1 - date2
-                    ' Only the Hours component of the difference is formatted, and whole days in
-                    ' the TimeSpan are not added. Both dates are parsed with 1/1/1850 as the
-                    ' default.
-                    Return FormateTemps(ts.Hours, ts.Minutes, ts.Seconds, -1, ts.Milliseconds)
+                    ' Whole days of the difference count as 24 hours each. Both dates are parsed
+                    ' with 1/1/1850 as the default.
+                    Return FormateTemps(ts.Days * 24 + ts.Hours, ts.Minutes, ts.Seconds, -1, ts.Milliseconds)
                 End If
             Else
                 If temps1.Length > 15 OrElse temps2.Length > 15 _

@@ -412,7 +412,8 @@ Partial Public Module ModCommun
             Dim h As Integer = Val(Left(temps, p1 - 1))
             Dim m As Integer = Val(Mid(temps, p1 + 1, 2))
             Dim s As Integer = Val(Mid(temps, p1 + 4, 2))
-            Dim ms As Integer = Val(Mid(temps, p1 + 7, 3))
+            ' The fraction is read as thousandths: ",9" gives 900 ms and ",99" gives 990 ms.
+            Dim ms As Integer = Val(Left(Mid(temps, p1 + 7, 3) & "00", 3))
             Dim res As New TimeSpan(0, h, m, s, ms)
             Return res
         Catch ex As Exception
@@ -640,9 +641,8 @@ Partial Public Module ModCommun
     Function ContainsUnicodeCharacter(ByVal s As String) As Boolean
         Dim input As Char() = s.ToCharArray()
         For Each c As Char In input
-            ' Asc goes through the current ANSI code page, so the result depends on that code
-            ' page.
-            If Asc(c) > 255 Then Return True
+            ' AscW gives the character's own code, whatever the current ANSI code page.
+            If AscW(c) > 255 Then Return True
         Next
         Return False
     End Function

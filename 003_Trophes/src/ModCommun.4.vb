@@ -211,12 +211,12 @@ Partial Public Module ModCommun
         For curKeyPos = 1 To CmpLen
             'calculate interval to search
             'ToPos needs to calculated firt because of FromPos limitation to 1
-            ToPos = curKeyPos + Index - 1
+            ToPos = curKeyPos + Index
             ' look not to far
             If curKeyPos <= Index Then
                 FromPos = 1
             Else
-                FromPos = curKeyPos - Index + 1
+                FromPos = curKeyPos - Index
             End If
             For curCmpPos = FromPos To ToPos
                 ' Mid past the end of prmCompareTo returns an empty string, so window positions

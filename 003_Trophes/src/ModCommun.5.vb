@@ -28,15 +28,18 @@ Partial Module ModCommun
         Dim nbDec As Integer = 0
         Dim valeurNbDec As Single = valeur
         Dim puissance10 As Integer = 0
-        Dim tPuissance As Single
+        Dim tPuissance As Decimal
 
         If Math.Truncate(valeur) = valeur Then
         Else
             ' Fractional part scaled by 10 until whole: 2.25 gives 0.25 × 10 = 2.5, then 25, so
-            ' puissance10 = 25. Whole values skip this and keep 0.
-            tPuissance = (valeur - Math.Truncate(valeur)) * 10
+            ' puissance10 = 25 and nbDec = 2. Whole values skip this and keep 0. The Decimal keeps
+            ' the digits as shown: 5.2 gives 2.
+            tPuissance = (CDec(valeur) - Math.Truncate(CDec(valeur))) * 10
+            nbDec = 1
             Do While Not Math.Truncate(tPuissance) = tPuissance
                 tPuissance *= 10
+                nbDec += 1
             Loop
             puissance10 = tPuissance
         End If
@@ -268,13 +271,13 @@ Partial Module ModCommun
 
             Next iCaractère
 
-            ' Unbalanced braces return the text without any substitution.
+            ' Unbalanced braces return the text without any substitution, escapes restored.
             If listeDébutsIndicesRégionsICU.Count <> listeFinsIndicesRégionsICU.Count Then
-                Return s
+                Return s.Replace("\\\1", "{").Replace("\\\2", "}").Replace("\\\3", "#")
             End If
 
             If listeDébutsIndicesRégionsICU.Count = 0 Then
-                Return s
+                Return s.Replace("\\\1", "{").Replace("\\\2", "}").Replace("\\\3", "#")
             End If
 
             'if must not be transformed
@@ -336,7 +339,7 @@ Partial Module ModCommun
                         Dim done As Boolean = False
                         For idSélecteur As Integer = 0 To listeValeursPossibles.Length - 1 Step 2
                             If listeValeursPossibles(idSélecteur).Trim = valeurVariable.ToString Then
-                                If Not listeValeursPossibles.Length < idSélecteur Then
+                                If Not listeValeursPossibles.Length < idSélecteur + 2 Then
                                     sRetour &= listeValeursPossibles(idSélecteur + 1)
                                     done = True
                                     Exit For
@@ -344,9 +347,10 @@ Partial Module ModCommun
                             End If
                         Next idSélecteur
 
-                        If Not done AndAlso listeValeursPossibles.Length > 1 Then
-                            If listeValeursPossibles(listeValeursPossibles.Length - 2) = "other" Then
-                                sRetour &= listeValeursPossibles(listeValeursPossibles.Length - 1)
+                        ' The split ends with an empty part, so "other" is the third part from the end.
+                        If Not done AndAlso listeValeursPossibles.Length > 2 Then
+                            If listeValeursPossibles(listeValeursPossibles.Length - 3).Trim = "other" Then
+                                sRetour &= listeValeursPossibles(listeValeursPossibles.Length - 2)
                             End If
                         End If
 
@@ -454,9 +458,7 @@ Partial Module ModCommun
 
         Using ms As New MemoryStream                 ' Convert Image to byte []
             img.Save(ms, imgFormat) ' enregistre l'image dans une collection d'octets depuis un objet stream
-            ' GetBuffer returns the stream's whole internal buffer, so the array can hold unused
-            ' bytes after the encoded image, and the base64 text built from it includes them.
-            Return ms.GetBuffer 'retourne le tableau d'octets depuis l'objet stream
+            Return ms.ToArray 'retourne le tableau d'octets depuis l'objet stream
         End Using
 
     End Function
@@ -547,16 +549,20 @@ Partial Module ModCommun
 
     Public Sub ImprimerTexteBrut(texte As String, titreDoc As String)
         ' Kept in a module field because each PrintPage call consumes it page by page, so only one
-        ' text can be previewed at a time.
+        ' text can be previewed at a time. Each print run (the preview, then printing from it)
+        ' starts again from the whole text.
         _stringToPrint = texte
         Dim pd As New System.Drawing.Printing.PrintDocument()
         pd.DocumentName = titreDoc
+        AddHandler pd.BeginPrint, Sub() _stringToPrint = texte
         AddHandler pd.PrintPage, AddressOf PrintDocumentTexteBrut_PrintPage
 
         Dim diag As New PrintPreviewDialog
         diag.ClientSize = New System.Drawing.Size(800, 600)
         diag.Document = pd
         diag.ShowDialog()
+        diag.Dispose()
+        pd.Dispose()
 
     End Sub
 
@@ -661,6 +667,8 @@ Partial Module ModCommun
                     ' failure and any error reading the body.
                     Dim reader As StreamReader = New StreamReader(DirectCast(ex, WebException).Response.GetResponseStream())
                     erreur &= " - " & reader.ReadToEnd
+                    reader.Close()
+                    DirectCast(ex, WebException).Response.Close()
                 End If
             Catch ex2 As Exception
             End Try

@@ -139,8 +139,8 @@ Partial Public Module ModCommun
                 Return _position
             End Get
             Set(value As Long)
-                ' Only the underlying stream moves here; the count returned by the getter is not
-                ' changed by this setter.
+                ' The count returned by the getter follows the stream to its new place.
+                _position = value
                 BaseStream.Seek(value, SeekOrigin.Begin)
                 ' Without discarding, the next read would return characters already buffered from
                 ' the old position.
@@ -157,6 +157,7 @@ Partial Public Module ModCommun
                 ' With UTF-8 and a marker of 2, the line "été" advances the position by 5 + 2 = 7
                 ' bytes.
                 _position += CurrentEncoding.GetByteCount(line)
+                _position += _nbCharFinLigne
             End If
 
             ' i assume the ReadLine method eats up eol marker.
@@ -168,7 +169,6 @@ Partial Public Module ModCommun
             ' & chr(10) is literal. above mentioned is portable
             ' since you can expect newline convention to be that of
             ' current platform
-            _position += _nbCharFinLigne
             Return line
         End Function
 

@@ -241,7 +241,7 @@ Partial Public Module ModCommun
 
     '===== Sauvegarde une date et une heure au format texte
     Public Function DateHeurePourSvgXML(aDate As Date) As String
-        Return aDate.ToString("yyyy'-'MM'-'dd hh':'mm':'ss'.'fff")
+        Return aDate.ToString("yyyy'-'MM'-'dd HH':'mm':'ss'.'fff")
     End Function
 
     Public Function DateHeureDepuisSvgXML(sDate As String) As Date
@@ -268,11 +268,12 @@ Partial Public Module ModCommun
                 ' occurrence is set aside as a group separator before the decimal mark is chosen.
                 If aDate.Split("."c).Length > 2 Then aDate = aDate.Replace(".", "¤")
                 If aDate.Split(","c).Length > 2 Then aDate = aDate.Replace(",", "¤")
+                ' With one of each, the earlier mark is the group separator.
                 If aDate.Contains(".") AndAlso aDate.Contains(",") Then
                     If aDate.IndexOf(".") > aDate.IndexOf(",") Then
-                        aDate = aDate.Replace(".", "¤")
-                    Else
                         aDate = aDate.Replace(",", "¤")
+                    Else
+                        aDate = aDate.Replace(".", "¤")
                     End If
                 End If
 

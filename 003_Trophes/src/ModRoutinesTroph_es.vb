@@ -294,6 +294,8 @@ Module ModRoutinesTrophées
 
                 'Comptage des places par critère
                 cpCpt.Clear()
+                CptExaeq.Clear()
+                RgsTup.Clear()
 
                 'Si plusieurs étapes, on prend le dernier général disponible
                 epre = "/Epreuve/Etapes/Etape[1]/Resultats/R"
@@ -515,7 +517,7 @@ Module ModRoutinesTrophées
                         ' The sum starts from the first non-empty time; empty times add
                         ' nothing.
                         If trophCoureur.sommeTemps Is Nothing OrElse trophCoureur.sommeTemps.Length = 0 Then
-                            trophCoureur.sommeTemps = trophCoureur.temps(i)
+                            trophCoureur.sommeTemps = If(trophCoureur.temps(i), "")
                         Else
                             If trophCoureur.temps(i) IsNot Nothing AndAlso trophCoureur.temps(i).Length > 0 Then
                                 trophCoureur.sommeTemps = Addtemps(trophCoureur.sommeTemps, trophCoureur.temps(i))
@@ -743,6 +745,7 @@ Module ModRoutinesTrophées
         End With
         FrmMainTrophées.ProgressBar.Visible = False
         frmDoublons.ShowDialog(FrmMainTrophées)
+        frmDoublons.Dispose()
 
     End Sub
 
@@ -1171,7 +1174,7 @@ Module ModRoutinesTrophées
 
             'Catégorie 2
             If drClass(FrmMainTrophées.colClassCatégorie2).ToString.Length > 0 Then
-                classementClax &= " ca2=""" & drClass(FrmMainTrophées.colClassCatégorie2).ToString & """"
+                classementClax &= " ca2=""" & ChaîneValeurXML(drClass(FrmMainTrophées.colClassCatégorie2).ToString) & """"
             End If
 
             classementClax &= " ip" & numColonneNbParticipations.ToString() & "=""" & drClass(FrmMainTrophées.colClassNbParticipations).ToString & """"
@@ -1415,6 +1418,11 @@ Module ModRoutinesTrophées
                 If dr(FrmMainTrophées.colClassLicence).ToString <> "" Then nodej.SetAttribute("l", dr(FrmMainTrophées.colClassLicence).ToString)
                 If dr(FrmMainTrophées.colClassNumUCI).ToString <> "" Then nodej.SetAttribute("l2", dr(FrmMainTrophées.colClassNumUCI).ToString)
                 If dr(FrmMainTrophées.colClassInfoPersoFusion).ToString <> "" Then nodej.SetAttribute("ipf", dr(FrmMainTrophées.colClassInfoPersoFusion).ToString)
+                If dr(FrmMainTrophées.colClassClub).ToString <> "" Then nodej.SetAttribute("cl", dr(FrmMainTrophées.colClassClub).ToString)
+                If dr(FrmMainTrophées.colClassAnnée).ToString <> "" Then nodej.SetAttribute("a", dr(FrmMainTrophées.colClassAnnée).ToString)
+                If dr(FrmMainTrophées.colClassCatégorie2).ToString <> "" Then nodej.SetAttribute("ca2", dr(FrmMainTrophées.colClassCatégorie2).ToString)
+                If dr(FrmMainTrophées.colClassNationalité).ToString <> "" Then nodej.SetAttribute("na", dr(FrmMainTrophées.colClassNationalité).ToString)
+                If dr(FrmMainTrophées.colClassDosReel).ToString <> "" Then nodej.SetAttribute("v", dr(FrmMainTrophées.colClassDosReel).ToString)
                 'Dossard d'origine (si constant sur tout le trophée)
                 If dr(FrmMainTrophées.colClassDosOriginalToujoursIdem) IsNot DBNull.Value Then
                     If CBool(dr(FrmMainTrophées.colClassDosOriginalToujoursIdem)) Then
@@ -1594,6 +1602,11 @@ Module ModRoutinesTrophées
                             End If
 
                             drClass(FrmMainTrophées.colClassInfoPersoFusion) = nodeCoureur.GetAttribute("ipf")
+                            drClass(FrmMainTrophées.colClassClub) = nodeCoureur.GetAttribute("cl")
+                            If nodeCoureur.HasAttribute("a") Then drClass(FrmMainTrophées.colClassAnnée) = CInt(Val(nodeCoureur.GetAttribute("a")))
+                            drClass(FrmMainTrophées.colClassCatégorie2) = nodeCoureur.GetAttribute("ca2")
+                            drClass(FrmMainTrophées.colClassNationalité) = nodeCoureur.GetAttribute("na")
+                            drClass(FrmMainTrophées.colClassDosReel) = nodeCoureur.GetAttribute("v")
 
                             drClass.Item(FrmMainTrophées.colClassBonus) = nodeCoureur.GetAttribute("bn")
 
@@ -1744,10 +1757,11 @@ Module ModRoutinesTrophées
         Implements IComparer(Of TPointEpreuve)
 
         Public Function Compare(x As TPointEpreuve, y As TPointEpreuve) As Integer Implements IComparer(Of TPointEpreuve).Compare
-            ' A race marked "*" always sorts after the other one, whatever the points or time.
-            If Trophée.Epreuves(x.indEpreuve).Nom.EndsWith("*") Then
+            ' A race marked "*" sorts after an unmarked one, whatever the points or time; two
+            ' marked races compare as two unmarked ones.
+            If Trophée.Epreuves(x.indEpreuve).Nom.EndsWith("*") AndAlso Not Trophée.Epreuves(y.indEpreuve).Nom.EndsWith("*") Then
                 Return 1
-            ElseIf Trophée.Epreuves(y.indEpreuve).Nom.EndsWith("*") Then
+            ElseIf Trophée.Epreuves(y.indEpreuve).Nom.EndsWith("*") AndAlso Not Trophée.Epreuves(x.indEpreuve).Nom.EndsWith("*") Then
                 Return -1
             Else
                 If Trophée.optionSommeTemps Then

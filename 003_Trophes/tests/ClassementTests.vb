@@ -69,6 +69,26 @@ Public Class ClassementTests
                       Cliquer(f.btnMajClassement)
                       Dim ligne = Enumerable.Range(0, f.gvClass.DataRowCount).Single(Function(h) f.gvClass.GetRowCellValue(h, f.gcolClassNomPrénom).ToString = "DUPONT Jean")
                       Assert.Equal("02h01'00", f.gvClass.GetRowCellValue(ligne, f.gcolClassTotal).ToString)
+
+                      ' Ranked by the loyalty bonus alone: an abandon, then no start in the last race.
+                      With NvTrophée(eCléFusionIndividus.licence, Course("T1", "1|DUPONT Jean|L1", "2|MARTIN Anne|L2|4"), Course("T2", "1|DUPONT Jean|L1"))
+                          .optionSommeTemps = True : .optionBonusFidélité = True : .optionPointsBonusFidélité = 2 : .optionBonusFidélitéAbandonCompris = True
+                      End With
+                      Cliquer(f.btnMajClassement)
+                      Assert.Equal({"DUPONT Jean|01h20'00", "MARTIN Anne|"}, Lignes(f, "NomPrénom", "SommeTemps"))
+                  End Sub)
+    End Sub
+
+    ''' With ties handled, each race ranks from 1: its first finisher never takes the place of the
+    ''' previous race's last one who had the same time.
+    <Fact>
+    Public Sub LesExAequoSeComptentCourseParCourse()
+        SurUnFilNeuf(Sub(f)
+                      NvTrophée(eCléFusionIndividus.licence,
+                                Course("E1", "1|DUPONT Jean|L1", "2|MARTIN Anne|L2"),
+                                Course("E2", "3|DURAND Paul|L3|4", "2|MARTIN Anne|L2")).optionGérerExaequos = True
+                      Cliquer(f.btnMajClassement)
+                      Assert.Equal("MARTIN Anne=16;DUPONT Jean=10", Totaux())
                   End Sub)
     End Sub
 

@@ -23,6 +23,7 @@ Public Class FenêtrePrincipaleTests
     <Fact>
     Public Sub AuDémarrageLaFenêtreEstEnFrançaisEtSansTrophée()
         Dim f = Global.Trophées.My.MyProject.Forms.FrmMainTrophées
+        TrophéeOuvert = False
         Dim précédent = SynchronizationContext.Current
         Dim retenus As New RetoursRetenus
         SynchronizationContext.SetSynchronizationContext(retenus)
@@ -46,8 +47,8 @@ Public Class FenêtrePrincipaleTests
     End Sub
 
     ''' Renaming in the shown window, the licence check's verdict held: Escape keeps the name, Enter
-    ''' renames at once. The editor, hidden while it holds the focus, gives it on, so a later focus
-    ''' change neither renames the trophy opened since nor marks it modified.
+    ''' renames at once, a blank name left by a click elsewhere shows the name again. The editor, hidden while it holds the focus, gives it on, so a later
+    ''' focus change neither renames the trophy opened since nor marks it modified.
     <Fact>
     Public Sub RenommerParEntréeOuÉchapPuisChangerDeFocus()
         SurUnFilNeuf(Sub(f)
@@ -68,12 +69,42 @@ Public Class FenêtrePrincipaleTests
                          Assert.Equal({"Nouveau trophée", "Nouveau trophée"}, {Trophée.Nom, f.lbNomTrophée.Text})
                          renommer("Challenge 2027", Keys.Enter)
                          Assert.Equal({"Challenge 2027", "Challenge 2027"}, {Trophée.Nom, f.lbNomTrophée.Text})
+                         Cliquer(f.lbNomTrophée)
+                         f.edtSaisieNom.Controls(0).Text = ""
+                         f.SelectNextControl(f.ActiveControl, True, True, True, True)
+                         Application.DoEvents()
+                         Assert.True(f.lbNomTrophée.Visible AndAlso Trophée.Nom = "Challenge 2027")
 
                          Trophée = New TTrophée("")
                          TrophéeModifié = False
                          f.SelectNextControl(f.ActiveControl, True, True, True, True)
                          Application.DoEvents()
                          Assert.False(TrophéeModifié OrElse Trophée.Nom = "Challenge 2027")
+                     End Sub)
+    End Sub
+
+    ''' A rules option in the shown window: a value validated by a click elsewhere stays when a later
+    ''' edit is cancelled by Escape.
+    <Fact>
+    Public Sub UneOptionValidéeResteAprèsUneSaisieAnnulée()
+        SurUnFilNeuf(Sub(f)
+                         SynchronizationContext.SetSynchronizationContext(New RetoursRetenus)
+                         f.Show()
+                         f.btnNouveau.PerformClick()
+                         Bouton(f, "R").Checked = True
+                         Dim saisir = Sub(valeur As Integer)
+                                          f.edtOptPointsRangs.Edit()
+                                          Application.DoEvents()
+                                          f.edtOptPointsRangs.Controls.OfType(Of DevExpress.XtraEditors.SpinEdit).Single.Value = valeur
+                                      End Sub
+                         saisir(30)
+                         f.chkOptBonus.Focus()
+                         Application.DoEvents()
+                         saisir(40)
+                         Dim échap = Message.Create(f.edtOptPointsRangs.Handle, &H100, New IntPtr(Keys.Escape), IntPtr.Zero)
+                         f.edtOptPointsRangs.PreProcessMessage(échap)
+                         Application.DoEvents()
+                         Assert.Equal({30, 30}, {f.edtOptPointsRangs.ValeurNumérique, Trophée.optionNbPointsRangs})
                      End Sub)
     End Sub
 

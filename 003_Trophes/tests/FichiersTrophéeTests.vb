@@ -31,11 +31,11 @@ Public Class FichiersTrophéeTests
         minuterie.Start()
     End Sub
 
-    ''' A race file with bibs 1 DUPONT Jean (M) and 2 MARTIN Anne (F), finishing in the given order.
+    ''' A race file with bibs 1 DUPONT Jean (M, club AC Ville, FRA) and 2 MARTIN Anne (F), finishing in the given order.
     Private Function Course(nom As String, ParamArray arrivée() As Integer) As String
         Dim chemin = Path.Combine(dossier, nom & ".clax")
         File.WriteAllText(chemin, "<Epreuve nom=""" & nom & """><Categories/><Series/><Parcours><P nom=""10km""/></Parcours><Etapes><Etape><Engages>" &
-            "<E d=""1"" n=""DUPONT Jean"" x=""M"" a=""1980"" ca=""SE"" p=""10km""/><E d=""2"" n=""MARTIN Anne"" x=""F"" a=""1990"" ca=""SE"" p=""10km""/></Engages><Resultats>" &
+            "<E d=""1"" n=""DUPONT Jean"" x=""M"" a=""1980"" ca=""SE"" c=""AC Ville"" na=""FRA"" p=""10km""/><E d=""2"" n=""MARTIN Anne"" x=""F"" a=""1990"" ca=""SE"" p=""10km""/></Engages><Resultats>" &
             String.Concat(arrivée.Select(Function(d, i) "<R d=""" & d & """ t=""00h4" & i & "'00,000""/>")) & "</Resultats></Etape></Etapes></Epreuve>")
         Return chemin
     End Function
@@ -48,6 +48,7 @@ Public Class FichiersTrophéeTests
         Trophée.cléFusionIndividus = eCléFusionIndividus.dossard
         Trophée.optionBonusFidélité = True
         Trophée.optionNbPointsRangs = 30
+        Trophée.optionEpreuvesMinTerminées = True
         Appeler(f, "ChargerTrophée", "")
         CalculTrophée()
         AffichageClassement()
@@ -56,7 +57,7 @@ Public Class FichiersTrophéeTests
     End Function
 
     Private Shared Function Classement(f As FrmMainTrophées) As String()()
-        Return f.DTClass.Rows.Cast(Of DataRow).Select(Function(r) {"NomPrénom", "Total", "Epr0", "Epr1"}.Select(Function(c) r(c).ToString).ToArray).ToArray
+        Return f.DTClass.Rows.Cast(Of DataRow).Select(Function(r) {"NomPrénom", "Total", "Epr0", "Epr1", "Club", "Année", "Nationalité"}.Select(Function(c) r(c).ToString).ToArray).ToArray
     End Function
 
     <Fact>
@@ -80,7 +81,7 @@ Public Class FichiersTrophéeTests
                          Assert.Equal(2D, Trophée.Epreuves(1).pondération)
                          Assert.Equal(2, f.pnlEpreuves.Controls.Count)
                          Assert.Equal(eCléFusionIndividus.dossard, Trophée.cléFusionIndividus)
-                         Assert.True(f.chkOptBonus.Checked)
+                         Assert.True(f.chkOptBonus.Checked AndAlso f.optNbMinFinies.Checked)
                          Assert.Equal(30, CInt(f.edtOptPointsRangs.ValeurNumérique))
                          Assert.Equal(avant, Classement(f))
                          Assert.Equal({"Course A", "Grand Prix B"}, {"Epr0", "Epr1"}.Select(Function(c) f.gvClass.Columns.ColumnByFieldName(c).Caption))
