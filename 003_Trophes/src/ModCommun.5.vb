@@ -667,8 +667,6 @@ Partial Module ModCommun
                     ' failure and any error reading the body.
                     Dim reader As StreamReader = New StreamReader(DirectCast(ex, WebException).Response.GetResponseStream())
                     erreur &= " - " & reader.ReadToEnd
-                    reader.Close()
-                    DirectCast(ex, WebException).Response.Close()
                 End If
             Catch ex2 As Exception
             End Try

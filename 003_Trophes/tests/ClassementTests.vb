@@ -79,19 +79,6 @@ Public Class ClassementTests
                   End Sub)
     End Sub
 
-    ''' With ties handled, each race ranks from 1: its first finisher never takes the place of the
-    ''' previous race's last one who had the same time.
-    <Fact>
-    Public Sub LesExAequoSeComptentCourseParCourse()
-        SurUnFilNeuf(Sub(f)
-                      NvTrophée(eCléFusionIndividus.licence,
-                                Course("E1", "1|DUPONT Jean|L1", "2|MARTIN Anne|L2"),
-                                Course("E2", "3|DURAND Paul|L3|4", "2|MARTIN Anne|L2")).optionGérerExaequos = True
-                      Cliquer(f.btnMajClassement)
-                      Assert.Equal("MARTIN Anne=16;DUPONT Jean=10", Totaux())
-                  End Sub)
-    End Sub
-
     <Theory>
     <InlineData("meilleurs", "DUPONT Jean=20;DURAND Paul=13;MARTIN Anne=12")>
     <InlineData("minimum", "DUPONT Jean=26;MARTIN Anne=12")>

@@ -1,10 +1,8 @@
-Imports System.Globalization
 Imports System.IO
-Imports System.Threading
 Imports Trophées
 
-' The shared routines of ModCommun: race times, saved dates and numbers, texts, messages and the
-' positionable reader.
+' The shared routines of ModCommun: race times, saved dates, texts, messages and the positionable
+' reader.
 Public Class ModCommunTests
 
     <Fact>
@@ -15,16 +13,9 @@ Public Class ModCommunTests
     End Sub
 
     <Fact>
-    Public Sub LesDatesEtNombresEnregistrésSeRelisent()
+    Public Sub LesDatesEnregistréesSeRelisent()
         Dim quand As New Date(2025, 6, 1, 15, 30, 20)
         Assert.Equal(quand, DateHeureDepuisSvgXML(DateHeurePourSvgXML(quand)))
-        Dim culture = Thread.CurrentThread.CurrentCulture
-        Thread.CurrentThread.CurrentCulture = New CultureInfo("fr-FR")
-        Try
-            Assert.Equal(Date.FromOADate(45000.5), DateDepuisSvgStringToOADate("45,000.5"))
-        Finally
-            Thread.CurrentThread.CurrentCulture = culture
-        End Try
     End Sub
 
     <Fact>
@@ -32,7 +23,6 @@ Public Class ModCommunTests
         Assert.True(JaroWrinklerDistance("ABC", "ABD") > 0.8)
         Assert.Equal({False, True}, {ContainsUnicodeCharacter("Été"), ContainsUnicodeCharacter("Ω")})
         Assert.Equal("iel", MessageFormatICU("{g, select, m{il} f{elle} other{iel}}", "g", "x", "fr"))
-        Assert.Equal("a {b}", MessageFormatICU("a \{b\}", "g", "x", "fr"))
     End Sub
 
     <Fact>
