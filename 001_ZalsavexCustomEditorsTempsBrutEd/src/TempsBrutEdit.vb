@@ -46,7 +46,7 @@ Public Class TempsBrutEdit
     End Sub
 
     Private ModeTexte As Boolean
-    Private ModeTexte2 As Boolean
+    Private ModeTexteValeurBrute As Boolean
 
     ''' <summary>
     ''' Obtient/définit la valeur éditée de l'éditeur TempsBrutEdit.
@@ -58,7 +58,7 @@ Public Class TempsBrutEdit
         Get
             ' While a direct Text write is in progress, the raw value is returned without
             ' conversion for storage.
-            If ModeTexte2 Then
+            If ModeTexteValeurBrute Then
                 Return MyBase.EditValue
             Else
                 Return Properties.GetTempsBrutPourStockage(MyBase.EditValue)
@@ -154,8 +154,8 @@ Public Class TempsBrutEdit
                         ' after DateMini gives 3, which is Jours(2). Past the seventh day it
                         ' stays on the last label, so Jours needs at least seven entries.
                         Dim jour As Integer = CInt(DateDiff(DateInterval.Day, dateMini.Date, d.Date) + 1)
-                        If jour > 7 Then
-                            jour = 7
+                        If jour > TempsBrutHelper.cNbJoursCourseMax Then
+                            jour = TempsBrutHelper.cNbJoursCourseMax
                         End If
                         rtn = Properties.Jours(jour - 1)
 
@@ -205,7 +205,7 @@ Public Class TempsBrutEdit
         Dim rtn As New Date(CInt(Val(Microsoft.VisualBasic.Left(tempsBrut, 4))), CInt(Val(tempsBrut.Substring(4, 2))), CInt(Val(tempsBrut.Substring(6, 2))), CInt(Val(tempsBrut.Substring(9, 2))), CInt(Val(tempsBrut.Substring(12, 2))), CInt(Val(tempsBrut.Substring(15, 2))))
         If tempsBrut.IndexOf(",") > 0 Then
             Dim millisecondes As String = Microsoft.VisualBasic.Right(tempsBrut, tempsBrut.Length - tempsBrut.IndexOf(",") - 1)
-            Dim m As Double = CDbl(Val(millisecondes))
+            Dim m As Double = Val(millisecondes)
             ' Digits after the comma are a decimal fraction of a second: "5" gives 500 ms,
             ' "25" gives 250 ms, "250" gives 250 ms.
             If millisecondes.Length = 1 Then
@@ -272,14 +272,14 @@ Public Class TempsBrutEdit
                 ' Both flags stay set only for the two Text writes and are reset even if a
                 ' write throws.
                 ModeTexte = True
-                ModeTexte2 = True
+                ModeTexteValeurBrute = True
                 Me.SuspendLayout()
                 Try
                     Me.Text = Properties.Jours(0) & "1"
                     Me.Text = Properties.Jours(0) & " "
                 Finally
                     Me.ResumeLayout()
-                    ModeTexte2 = False
+                    ModeTexteValeurBrute = False
                     ModeTexte = False
                 End Try
                 Me.SelectionLength = 0
@@ -474,14 +474,14 @@ Public Class TempsBrutEdit
                     EditValue = valeur
                 Else
                     ModeTexte = True
-                    ModeTexte2 = True
+                    ModeTexteValeurBrute = True
                     Me.SuspendLayout()
                     Try
                         Me.Text = nouvJour & "1"
                         Me.Text = nouvJour & " "
                     Finally
                         Me.ResumeLayout()
-                        ModeTexte2 = False
+                        ModeTexteValeurBrute = False
                         ModeTexte = False
                     End Try
                 End If
@@ -517,8 +517,7 @@ Public Class TempsBrutEdit
             Exit Sub
         End If
 
-        Dim keyChar As Char = e.KeyChar
-        Select Case keyChar
+        Select Case e.KeyChar
             Case "0"c
                 PréfixeHeurePrésenté = False
             Case Else
