@@ -1,4 +1,0 @@
-Partial Class FrmMainTrophées
-    Inherits DevExpress.XtraBars.ToolbarForm.ToolbarForm
-
-End Class
