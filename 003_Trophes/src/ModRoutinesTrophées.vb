@@ -10,38 +10,38 @@ Module ModRoutinesTrophées
         ' in the order of Trophée.Epreuves, then ranks. Any exception stops the calculation
         ' and is shown as a message.
         Dim i As Integer
-        Dim indVarTrophée As Integer
-        Dim Nbr As Integer
-        Dim e As Integer
-        Dim e1 As Integer
-        Dim rgs As Integer
+        Dim indEpreuve As Integer
+        Dim place As Integer
+        Dim nbEtapes As Integer
+        Dim indEtape As Integer
+        Dim rang As Integer
         Dim nom As String
-        Dim epreuve As String
+        Dim course As String
         Dim nomcat As String
         Dim nomcat2 As String
         Dim Sx As String
         Dim sTps As String
         Dim cleCompCoureur As String
         Dim listeIncohérences As String
-        Dim epre As String
+        Dim xpathRésultats As String
         Dim tabPtsEpr As String()
-        Dim cpCpt As New Dictionary(Of String, Integer)
-        Dim CptExaeq As New Dictionary(Of String, String)
-        Dim RgsTup As New Dictionary(Of String, Integer)
+        Dim cptPlaces As New Dictionary(Of String, Integer)
+        Dim dernierTempsGroupe As New Dictionary(Of String, String)
+        Dim dernierRangGroupe As New Dictionary(Of String, Integer)
         Dim typeTemps As eTypeTemps
         Dim dicCoureurs As New Dictionary(Of String, TCoureur)
-        Dim dicDossOrig As New Dictionary(Of Integer, String)
+        Dim dicDossardClé As New Dictionary(Of Integer, String)
         Dim xmlDoc As New XmlDocument()
         Dim infoPers As TInfoPersoEpreuve()
         Dim cléFusion As String
         Dim dossAct As Integer
         Dim coureur As TCoureur
-        Dim diviserSiNécessaireSommePoints As Single
-        Dim diviserPointsBonusFidélité As Integer
-        Dim nbEpre As Integer
-        Dim ptsMultiplié As Integer
-        Dim ptss As String()
-        Dim aCalculer As String
+        Dim pointsEpreuve As Single
+        Dim bonusFidélité As Integer
+        Dim nbRésultatsExclus As Integer
+        Dim pointsBonus As Integer
+        Dim barèmesParSexe As String()
+        Dim barème As String
 
         listeIncohérences = ""
         nomcat = ""
@@ -61,10 +61,10 @@ Module ModRoutinesTrophées
             '----------------------------------------
             'Lecture de l'engagement de chaque épreuve
             '----------------------------------------
-            indVarTrophée = 0
+            indEpreuve = 0
             For Each epr As TEpreuveTrophée In Trophée.Epreuves
-                If indVarTrophée > 0 Then
-                    FrmMainTrophées.ProgressBar.EditValue = indVarTrophée
+                If indEpreuve > 0 Then
+                    FrmMainTrophées.ProgressBar.EditValue = indEpreuve
                 End If
                 ' Lets the progress bar repaint; the form stays responsive while files are
                 ' read.
@@ -80,23 +80,23 @@ Module ModRoutinesTrophées
                 epr.unisexe = xmlDoc.DocumentElement.HasAttribute("sxp")
 
                 'Paramétrage des catégories (supposé identique pour toutes les épreuves)
-                If indVarTrophée = 0 OrElse Trophée.sxCatégories = "" Then
+                If indEpreuve = 0 OrElse Trophée.sxCatégories = "" Then
                     If xmlDoc.SelectSingleNode("/Epreuve/Categories") IsNot Nothing Then
                         Trophée.sxCatégories = xmlDoc.SelectSingleNode("/Epreuve/Categories").InnerXml
                     End If
                 End If
 
                 'Paramétrage des séries (supposé identique pour toutes les épreuves)
-                If indVarTrophée = 0 OrElse Trophée.sxSéries = "" Then
+                If indEpreuve = 0 OrElse Trophée.sxSéries = "" Then
                     If xmlDoc.SelectSingleNode("/Epreuve/Series") IsNot Nothing Then
                         Trophée.sxSéries = xmlDoc.SelectSingleNode("/Epreuve/Series").InnerXml
                     End If
                 End If
 
-                e = xmlDoc.SelectNodes("/Epreuve/Etapes/Etape").Count
+                nbEtapes = xmlDoc.SelectNodes("/Epreuve/Etapes/Etape").Count
 
-                dicDossOrig.Clear()
-                If indVarTrophée = 0 Then Trophée.Catégories.Clear()
+                dicDossardClé.Clear()
+                If indEpreuve = 0 Then Trophée.Catégories.Clear()
 
                 Dim ipCleFusion As Integer = -1
 
@@ -132,7 +132,7 @@ Module ModRoutinesTrophées
                     ' two.
                     cléFusion = cléFusion.Replace("-", " ")
                     cléFusion = cléFusion.Replace(".", " ")
-                    cléFusion = cléFusion.Replace(ChrW(160), " ")
+                    cléFusion = cléFusion.Replace(cSéparateurNomPrénom, " ")
                     cléFusion = cléFusion.Replace("  ", " ")
                     Dim lstPrenoms() As String = cléFusion.Split(" "c)
                     cléFusion = ""
@@ -159,7 +159,7 @@ Module ModRoutinesTrophées
                     End If
 
                     ' The bib was already added to liDossCours above. A runner skipped here is
-                    ' therefore still in that list but absent from dicDossOrig, which is why
+                    ' therefore still in that list but absent from dicDossardClé, which is why
                     ' the results loop checks both.
                     If cléFusion Is Nothing OrElse cléFusion.Trim.Length = 0 Then Continue For
 
@@ -229,18 +229,18 @@ Module ModRoutinesTrophées
                         If .adresse Is Nothing OrElse .adresse.Length = 0 OrElse evCoureur.GetAttribute("ad").Length > 0 Then
 
                             'On ne remplace pas une adresse complète (avec ville) par une adresse sans ville
-                            Dim tab As String()
-                            Dim tabEAX As String()
-                            Dim TourAdrCp As Boolean
+                            Dim tabAdresse As String()
+                            Dim tabNouvelleAdresse As String()
+                            Dim remplacerAdresse As Boolean
                             ' With no stored address, any new value is taken, even an empty
                             ' one.
-                            TourAdrCp = True
+                            remplacerAdresse = True
                             If .adresse IsNot Nothing Then
-                                tab = .adresse.Split("|"c)
-                                tabEAX = evCoureur.GetAttribute("ad").Split("|"c)
+                                tabAdresse = .adresse.Split("|"c)
+                                tabNouvelleAdresse = evCoureur.GetAttribute("ad").Split("|"c)
 
-                                ReDim Preserve tab(4)
-                                ReDim Preserve tabEAX(4)
+                                ReDim Preserve tabAdresse(4)
+                                ReDim Preserve tabNouvelleAdresse(4)
 
                                 ' Field 2 of the pipe-separated address is the field exported
                                 ' as the postal code. A stored address whose field 2 is longer
@@ -249,10 +249,10 @@ Module ModRoutinesTrophées
                                 ' always exists, and padded entries are Nothing. Example:
                                 ' stored "1 rue A||75001|Paris", new "1 rue A", so the stored
                                 ' address is kept.
-                                If tab(2) IsNot Nothing AndAlso tab(2).Length > 2 AndAlso (tabEAX(2) Is Nothing OrElse tabEAX(2).Trim.Length < 2) Then TourAdrCp = False
+                                If tabAdresse(2) IsNot Nothing AndAlso tabAdresse(2).Length > 2 AndAlso (tabNouvelleAdresse(2) Is Nothing OrElse tabNouvelleAdresse(2).Trim.Length < 2) Then remplacerAdresse = False
                             End If
 
-                            If TourAdrCp Then .adresse = evCoureur.GetAttribute("ad")
+                            If remplacerAdresse Then .adresse = evCoureur.GetAttribute("ad")
                         End If
 
                         If .tel Is Nothing OrElse .tel.Length = 0 Then .tel = evCoureur.GetAttribute("tl")
@@ -286,39 +286,39 @@ Module ModRoutinesTrophées
                     ' to the merge key is how they find their runner. It is cleared for each
                     ' race. A bib listed twice in one race makes Add throw, and the outer
                     ' Catch then ends the whole calculation.
-                    dicDossOrig.Add(dossAct, cléFusion)
+                    dicDossardClé.Add(dossAct, cléFusion)
 
                     Application.DoEvents()
 
                 Next
 
                 'Comptage des places par critère
-                cpCpt.Clear()
-                CptExaeq.Clear()
-                RgsTup.Clear()
+                cptPlaces.Clear()
+                dernierTempsGroupe.Clear()
+                dernierRangGroupe.Clear()
 
                 'Si plusieurs étapes, on prend le dernier général disponible
-                epre = "/Epreuve/Etapes/Etape[1]/Resultats/R"
-                If e > 1 Then
-                    For e1 = e To 1 Step -1
-                        epre = "/Epreuve/Etapes/Etape[" & e1.ToString & "]/General/R"
-                        If xmlDoc.SelectNodes(epre).Count > 0 Then
+                xpathRésultats = "/Epreuve/Etapes/Etape[1]/Resultats/R"
+                If nbEtapes > 1 Then
+                    For indEtape = nbEtapes To 1 Step -1
+                        xpathRésultats = "/Epreuve/Etapes/Etape[" & indEtape.ToString & "]/General/R"
+                        If xmlDoc.SelectNodes(xpathRésultats).Count > 0 Then
                             Exit For
                         End If
                     Next
                 End If
 
                 'Récupération des points et calcul du nombre de participations pour chaque coureur
-                For Each evResultat As XmlElement In xmlDoc.SelectNodes(epre)
+                For Each evResultat As XmlElement In xmlDoc.SelectNodes(xpathRésultats)
 
                     dossAct = CInt(Val(evResultat.GetAttribute("d")))
                     ' Only bibs from this race's entry list that passed the course filter and
                     ' the empty-name test are scored.
                     If Not liDossCours.Contains(dossAct) Then Continue For
 
-                    If Not dicDossOrig.ContainsKey(dossAct) Then Continue For
+                    If Not dicDossardClé.ContainsKey(dossAct) Then Continue For
 
-                    cléFusion = dicDossOrig(dossAct)
+                    cléFusion = dicDossardClé(dossAct)
                     If Not dicCoureurs.ContainsKey(cléFusion) Then Continue For
 
                     coureur = dicCoureurs(cléFusion)
@@ -343,7 +343,7 @@ Module ModRoutinesTrophées
                             nomcat2 = coureur.catégorie2
                         End If
                         'Course
-                        epreuve = coureur.Course.Trim
+                        course = coureur.Course.Trim
                         'Sexe
                         Sx = ""
                         If Trophée.optionHommesFemmes Then
@@ -353,42 +353,42 @@ Module ModRoutinesTrophées
                         sTps = evResultat.GetAttribute("t")
 
                         'Place par rapport au critère du trophée
-                        Nbr = 1
+                        place = 1
                         ' Key of the place counter: course, category, series and sex joined by
                         ' "¤". Parts whose option is off stay empty, so without options
                         ' everyone in a course shares one counter. Results are read in file
                         ' order, so a runner's place is their order within the group. For
                         ' example, the third "SE" in course "10km" gets place 3 even if 15th
                         ' overall.
-                        cleCompCoureur = epreuve & "¤" & nomcat & "¤" & nomcat2 & "¤" & Sx
-                        If cpCpt.ContainsKey(cleCompCoureur) Then
-                            Nbr = cpCpt(cleCompCoureur) + 1
+                        cleCompCoureur = course & "¤" & nomcat & "¤" & nomcat2 & "¤" & Sx
+                        If cptPlaces.ContainsKey(cleCompCoureur) Then
+                            place = cptPlaces(cleCompCoureur) + 1
                         End If
-                        cpCpt.Item(cleCompCoureur) = Nbr
-                        rgs = Nbr
+                        cptPlaces.Item(cleCompCoureur) = place
+                        rang = place
 
                         'Option gestion des ex aequo
                         If Trophée.optionGérerExaequos Then
                             ' A tie is recognised only against the last time stored for the
                             ' same group, so tied runners must be consecutive in the file.
-                            ' Times 1:00, 1:00, 1:05 give places 1, 1, 3, because cpCpt keeps
+                            ' Times 1:00, 1:00, 1:05 give places 1, 1, 3, because cptPlaces keeps
                             ' counting every runner.
-                            If CptExaeq.ContainsKey(cleCompCoureur) AndAlso CptExaeq(cleCompCoureur) = sTps Then
-                                Nbr = RgsTup(cleCompCoureur)
-                                rgs = Nbr
+                            If dernierTempsGroupe.ContainsKey(cleCompCoureur) AndAlso dernierTempsGroupe(cleCompCoureur) = sTps Then
+                                place = dernierRangGroupe(cleCompCoureur)
+                                rang = place
                             Else
-                                RgsTup(cleCompCoureur) = Nbr
+                                dernierRangGroupe(cleCompCoureur) = place
                             End If
-                            CptExaeq(cleCompCoureur) = sTps
+                            dernierTempsGroupe(cleCompCoureur) = sTps
                         End If
 
                         'Points de la place
-                        diviserSiNécessaireSommePoints = 0
+                        pointsEpreuve = 0
                         If Trophée.optionPointsRangs Then
-                            If Nbr <= Trophée.optionNbPointsRangs Then
+                            If place <= Trophée.optionNbPointsRangs Then
                                 ' Points equal the place, up to optionNbPointsRangs; later
                                 ' places score 0.
-                                diviserSiNécessaireSommePoints = rgs
+                                pointsEpreuve = rang
                             End If
                         ElseIf Trophée.optionTravailSurPointsDesEpreuves Then
                             'Points déjà attribués sur les épreuves
@@ -396,16 +396,16 @@ Module ModRoutinesTrophées
                                 ' In a file marked aPoints, the "t" attribute is the points.
                                 ' Val reads the leading number with a dot as decimal separator
                                 ' and gives 0 for text.
-                                diviserSiNécessaireSommePoints = CSng(Val(sTps))
+                                pointsEpreuve = CSng(Val(sTps))
                             ElseIf Trophée.optionDonnéePourPointsDesEpreuves IsNot Nothing AndAlso Trophée.optionDonnéePourPointsDesEpreuves.Length > 0 Then
                                 'Points lus dans une info perso
-                                If coureur.infosPerso.ContainsKey(Trophée.optionDonnéePourPointsDesEpreuves) Then diviserSiNécessaireSommePoints = CSng(Val(coureur.infosPerso(Trophée.optionDonnéePourPointsDesEpreuves)))
+                                If coureur.infosPerso.ContainsKey(Trophée.optionDonnéePourPointsDesEpreuves) Then pointsEpreuve = CSng(Val(coureur.infosPerso(Trophée.optionDonnéePourPointsDesEpreuves)))
                             Else
-                                diviserSiNécessaireSommePoints = SingleDepuisSvgXML(evResultat.GetAttribute("p"))
+                                pointsEpreuve = SingleDepuisSvgXML(evResultat.GetAttribute("p"))
                             End If
                         Else
                             'Barème de points de l'épreuve, séparés par des virgules (éventuellement par sexe)
-                            tabPtsEpr = New String(-1) {}
+                            tabPtsEpr = New String() {}
                             If epr.points.Trim.Length > 0 Then
                                 If epr.points.Contains("F") Then
                                     ' A scale containing "F" is split on "F" and "X". Part 0
@@ -414,55 +414,55 @@ Module ModRoutinesTrophées
                                     ' a woman placed 2nd gets 15. Sx is empty unless
                                     ' optionHommesFemmes is set, so without that option part 0
                                     ' always applies.
-                                    ptss = epr.points.Split("F"c, "X"c)
-                                    aCalculer = ptss(0)
+                                    barèmesParSexe = epr.points.Split("F"c, "X"c)
+                                    barème = barèmesParSexe(0)
                                     Select Case Sx
                                         Case "F"
-                                            aCalculer = ptss(1)
+                                            barème = barèmesParSexe(1)
                                         Case "X"
-                                            If ptss.Length > 2 Then
-                                                aCalculer = ptss(2)
+                                            If barèmesParSexe.Length > 2 Then
+                                                barème = barèmesParSexe(2)
                                             End If
                                     End Select
-                                    tabPtsEpr = aCalculer.Split(","c)
+                                    tabPtsEpr = barème.Split(","c)
                                 Else
                                     tabPtsEpr = epr.points.Split(","c)
                                 End If
                             End If
 
                             ' A place beyond the end of the scale, or an entry that is not
-                            ' numeric, leaves 0 points. The scale is indexed by rgs, so tied
+                            ' numeric, leaves 0 points. The scale is indexed by rang, so tied
                             ' runners get the same points.
-                            If tabPtsEpr.Length > (rgs - 1) AndAlso IsNumeric(tabPtsEpr(rgs - 1)) Then
-                                diviserSiNécessaireSommePoints = CSng(tabPtsEpr(rgs - 1))
+                            If tabPtsEpr.Length > (rang - 1) AndAlso IsNumeric(tabPtsEpr(rang - 1)) Then
+                                pointsEpreuve = CSng(tabPtsEpr(rang - 1))
                             End If
                             'Pondération de l'épreuve
                             If epr.pondération > 0 Then
                                 ' Weighting applies only to scale points. CInt rounds half to
                                 ' even, so 15 × 1.5 = 22.5 gives 22.
-                                diviserSiNécessaireSommePoints = CInt(diviserSiNécessaireSommePoints * epr.pondération)
+                                pointsEpreuve = CInt(pointsEpreuve * epr.pondération)
                             End If
                         End If
                     Else
                         'Temps non conventionnel : place trop grande pour ne pas marquer de points
-                        Nbr = 99999
-                        diviserSiNécessaireSommePoints = 0
+                        place = 99999
+                        pointsEpreuve = 0
                         sTps = String.Empty
                     End If
 
                     'Stockage de la place, des points et du temps pour l'épreuve
-                    coureur.places(indVarTrophée) = Nbr
+                    coureur.places(indEpreuve) = place
 
                     ' When ranking by category or series, a runner whose category or series is
                     ' empty keeps the place but scores no points for this race.
                     If (Not Trophée.optionCalculSurRangsParCatégorie OrElse nomcat <> "") AndAlso (Not Trophée.optionCalculSurRangsParSérie OrElse nomcat2 <> "") Then
                         ' Points read from a race file or a personal-info column may be
                         ' fractional; CInt rounds them to a whole number here.
-                        coureur.points(indVarTrophée) = CInt(diviserSiNécessaireSommePoints)
+                        coureur.points(indEpreuve) = CInt(pointsEpreuve)
                     End If
 
                     If Trophée.optionSommeTemps Then
-                        coureur.temps(indVarTrophée) = sTps
+                        coureur.temps(indEpreuve) = sTps
                     End If
 
                     dicCoureurs(cléFusion) = coureur
@@ -473,7 +473,7 @@ Module ModRoutinesTrophées
                 ' The race index must advance only after all of this race's results are
                 ' stored. It is the slot used in places, points and temps, and it matches the
                 ' race's position in Trophée.Epreuves.
-                indVarTrophée += 1
+                indEpreuve += 1
             Next
 
             For Each trophCoureur As TCoureur In dicCoureurs.Values
@@ -538,13 +538,13 @@ Module ModRoutinesTrophées
                         ' The count is participations when abandons are included, else
                         ' finished races. Example: 5 points × 4 races = 20, cut to 15 if the
                         ' maximum is 15.
-                        diviserPointsBonusFidélité = Trophée.optionPointsBonusFidélité * CInt(IIf(Trophée.optionBonusFidélitéAbandonCompris, trophCoureur.participations, trophCoureur.nbEpreuvesTerminées))
+                        bonusFidélité = Trophée.optionPointsBonusFidélité * CInt(IIf(Trophée.optionBonusFidélitéAbandonCompris, trophCoureur.participations, trophCoureur.nbEpreuvesTerminées))
                         'Maximum du bonus de fidélité
-                        If Trophée.optionMaxBonusFidélité > 0 AndAlso diviserPointsBonusFidélité > Trophée.optionMaxBonusFidélité Then
-                            diviserPointsBonusFidélité = Trophée.optionMaxBonusFidélité
+                        If Trophée.optionMaxBonusFidélité > 0 AndAlso bonusFidélité > Trophée.optionMaxBonusFidélité Then
+                            bonusFidélité = Trophée.optionMaxBonusFidélité
                         End If
-                        trophCoureur.bonusPoints += diviserPointsBonusFidélité
-                        trophCoureur.totalPoints += diviserPointsBonusFidélité
+                        trophCoureur.bonusPoints += bonusFidélité
+                        trophCoureur.totalPoints += bonusFidélité
                     End If
                 End If
 
@@ -552,16 +552,16 @@ Module ModRoutinesTrophées
                 If Trophée.optionBonusPourChaqueAutreRésultatExclu > 0 AndAlso Trophée.optionGarderMeilleursRésultats Then
                     ' Bonus for each counted race beyond the kept number, capped by the same
                     ' maximum as loyalty. Example: 6 finished, 4 kept, 3 points each, gives 6.
-                    nbEpre = CInt(IIf(Trophée.optionBonusFidélitéAbandonCompris, trophCoureur.participations, trophCoureur.nbEpreuvesTerminées)) - Trophée.optionNbMeilleursRésultats
-                    If trophCoureur.totalPoints >= 0 AndAlso (nbEpre > 0) Then
+                    nbRésultatsExclus = CInt(IIf(Trophée.optionBonusFidélitéAbandonCompris, trophCoureur.participations, trophCoureur.nbEpreuvesTerminées)) - Trophée.optionNbMeilleursRésultats
+                    If trophCoureur.totalPoints >= 0 AndAlso (nbRésultatsExclus > 0) Then
 
-                        ptsMultiplié = Trophée.optionBonusPourChaqueAutreRésultatExclu * nbEpre
+                        pointsBonus = Trophée.optionBonusPourChaqueAutreRésultatExclu * nbRésultatsExclus
 
-                        If Trophée.optionMaxBonusFidélité > 0 AndAlso ptsMultiplié > Trophée.optionMaxBonusFidélité Then
-                            ptsMultiplié = Trophée.optionMaxBonusFidélité
+                        If Trophée.optionMaxBonusFidélité > 0 AndAlso pointsBonus > Trophée.optionMaxBonusFidélité Then
+                            pointsBonus = Trophée.optionMaxBonusFidélité
                         End If
-                        trophCoureur.bonusPoints += ptsMultiplié
-                        trophCoureur.totalPoints += ptsMultiplié
+                        trophCoureur.bonusPoints += pointsBonus
+                        trophCoureur.totalPoints += pointsBonus
 
                     End If
                 End If
@@ -570,9 +570,9 @@ Module ModRoutinesTrophées
                 If Trophée.optionBonusSurNbParticipations Then
                     ' A flat bonus, given once when the count reaches the minimum.
                     If CInt(IIf(Trophée.optionBonusFidélitéAbandonCompris, trophCoureur.participations, trophCoureur.nbEpreuvesTerminées)) >= Trophée.optionNbParticipationMiniPourBonus Then
-                        ptsMultiplié = Trophée.optionPointsBonusSurNbParticipations
-                        trophCoureur.bonusPoints += ptsMultiplié
-                        trophCoureur.totalPoints += ptsMultiplié
+                        pointsBonus = Trophée.optionPointsBonusSurNbParticipations
+                        trophCoureur.bonusPoints += pointsBonus
+                        trophCoureur.totalPoints += pointsBonus
                     End If
                 End If
 
@@ -799,25 +799,25 @@ Module ModRoutinesTrophées
                     RowCl(.colClassParcours) = coureur.Course
 
                     'Résultats de chaque épreuve
-                    Dim indPourAccès As Integer = 0
+                    Dim indEpreuve As Integer = 0
                     For Each epre As TEpreuveTrophée In Trophée.Epreuves
                         If Trophée.optionSommeTemps Then
-                            If coureur.temps(indPourAccès) IsNot Nothing AndAlso coureur.temps(indPourAccès).Length > 0 Then
+                            If coureur.temps(indEpreuve) IsNot Nothing AndAlso coureur.temps(indEpreuve).Length > 0 Then
                                 ' Columns are named "Epr" plus the race index; the export and
                                 ' the save read the same names. In time mode, a
                                 ' non-conventional result has an empty time and is not shown.
-                                RowCl("Epr" & indPourAccès) = coureur.temps(indPourAccès) & IIf(Trophée.optionPointsSansMentionPlace, "", " (" & coureur.places(indPourAccès) & ")").ToString
+                                RowCl("Epr" & indEpreuve) = coureur.temps(indEpreuve) & IIf(Trophée.optionPointsSansMentionPlace, "", " (" & coureur.places(indEpreuve) & ")").ToString
                             End If
                         Else
                             ' Place 0 means absent, and 99999 means a non-conventional time;
                             ' neither shows points. A shown cell reads like "18 (3)" for 18
                             ' points at 3rd place.
-                            If coureur.places(indPourAccès) > 0 AndAlso coureur.places(indPourAccès) <> 99999 Then
-                                RowCl("Epr" & indPourAccès) = coureur.points(indPourAccès) & IIf(Trophée.optionPointsSansMentionPlace, "", " (" & coureur.places(indPourAccès) & ")").ToString
+                            If coureur.places(indEpreuve) > 0 AndAlso coureur.places(indEpreuve) <> 99999 Then
+                                RowCl("Epr" & indEpreuve) = coureur.points(indEpreuve) & IIf(Trophée.optionPointsSansMentionPlace, "", " (" & coureur.places(indEpreuve) & ")").ToString
                             End If
                         End If
 
-                        indPourAccès += 1
+                        indEpreuve += 1
                     Next
 
                     RowCl(.colClassNbParticipations) = coureur.participations
@@ -869,7 +869,7 @@ Module ModRoutinesTrophées
         Dim numColonneBonus As Integer
         Dim classementClax As String
         Dim infoPers As TInfoPersoEpreuve()
-        Dim infoPersCML As String
+        Dim infoPersXML As String
         Dim avecBonus As Boolean
 
         'Flag de dossards constants sur le trophée
@@ -938,7 +938,7 @@ Module ModRoutinesTrophées
         'Définition des infos perso du fichier généré
         infoPers = Trophée.InfosPersoCommunes
 
-        infoPersCML = ""
+        infoPersXML = ""
         ' Column ids run in a fixed order. Example with 2 common infos, 3 races and a bonus: 0
         ' postal code, 1 city, 2–3 infos, 4 participations, 5–7 races, 8 bonus, then any kept
         ' calculated columns.
@@ -946,7 +946,7 @@ Module ModRoutinesTrophées
 
         'Code postal
         numColCodePostal = indInfoPers
-        infoPersCML &= "<I id=""" & indInfoPers.ToString() &
+        infoPersXML &= "<I id=""" & indInfoPers.ToString() &
         """ nm=""" & ChaîneValeurXML(ChargerChaîne(164)) &
         """ lb=""" & ChaîneValeurXML(ChargerChaîne(164)) &
         """ tp=""0"" geng=""1"" gres=""1"" />"
@@ -954,7 +954,7 @@ Module ModRoutinesTrophées
         'Ville
         indInfoPers += 1
         numColVille = indInfoPers
-        infoPersCML &= "<I id=""" & indInfoPers.ToString() &
+        infoPersXML &= "<I id=""" & indInfoPers.ToString() &
         """ nm=""" & ChaîneValeurXML(ChargerChaîne(165)) &
         """ lb=""" & ChaîneValeurXML(ChargerChaîne(165)) &
         """ tp=""0"" geng=""1"" gres=""1"" />"
@@ -963,7 +963,7 @@ Module ModRoutinesTrophées
         Dim indInfoPersListePartCoureur As Integer = 0
         For Each ip As TInfoPersoEpreuve In infoPers
             indInfoPers += 1
-            infoPersCML &= "<I id=""" & indInfoPers.ToString() &
+            infoPersXML &= "<I id=""" & indInfoPers.ToString() &
             """ nm=""" & ChaîneValeurXML(ip.nom) &
             """ lb=""" & ChaîneValeurXML(ip.nom) &
             """ tp=""" & ip.typeDonnée.ToString() &
@@ -978,7 +978,7 @@ Module ModRoutinesTrophées
         'Nombre de participations
         indInfoPers += 1
         numColonneNbParticipations = indInfoPers
-        infoPersCML &= "<I id=""" & indInfoPers.ToString() &
+        infoPersXML &= "<I id=""" & indInfoPers.ToString() &
             """ nm=""" & ChaîneValeurXML(ChargerChaîne(157)) &
             """ lb=""" & ChaîneValeurXML(ChargerChaîne(157)) &
             """ tp=""3"" c=""1"" gres=""1"" pub=""1"" />"
@@ -995,7 +995,7 @@ Module ModRoutinesTrophées
             ' the same id.
             epre.indInfoPersoColonnePointsDeLEpreuveDansClaxTrophéeFinal = indInfoPers
 
-            infoPersCML &= "<I id=""" & indInfoPers.ToString() &
+            infoPersXML &= "<I id=""" & indInfoPers.ToString() &
                                 """ nm=""" & ChaîneValeurXML(nomEpreuve) &
                                 """ lb=""" & ChaîneValeurXML(nomEpreuve) &
                                 """ tp=""0"" c=""1"" vd=""""  gres=""1"" pub=""1"" />"
@@ -1009,7 +1009,7 @@ Module ModRoutinesTrophées
 
             Dim txtEntTrophee As String = "Bonus"
 
-            infoPersCML &= "<I id=""" & indInfoPers.ToString() &
+            infoPersXML &= "<I id=""" & indInfoPers.ToString() &
                 """ nm=""" & ChaîneValeurXML(txtEntTrophee) &
                 """ lb=""" & ChaîneValeurXML(txtEntTrophee) &
                 """ tp=""0"" c=""1"" vd=""""  gres=""1"" pub=""1"" />"
@@ -1025,7 +1025,7 @@ Module ModRoutinesTrophées
                 If ipCalc.HasAttribute("calc") Then
                     indInfoPers += 1
                     ipCalc.SetAttribute("id", indInfoPers.ToString())
-                    infoPersCML &= ipCalc.OuterXml
+                    infoPersXML &= ipCalc.OuterXml
                 End If
             Next
         End If
@@ -1033,7 +1033,7 @@ Module ModRoutinesTrophées
             nodeIP = XDoc.CreateElement("IP")
             XDoc.DocumentElement.AppendChild(nodeIP)
         End If
-        nodeIP.InnerXml = infoPersCML
+        nodeIP.InnerXml = infoPersXML
 
         'Liste des parcours si les courses sont conservées
         If Trophée.optionConserverCoursesConcurrents Then
@@ -1062,7 +1062,7 @@ Module ModRoutinesTrophées
         ' zero, and no two rows share a bib. A single failing row switches the whole file to
         ' running numbers from 1. The test reads the grid table, so the grid must already be
         ' filled by AffichageClassement or RécupérationTrophée.
-        Dim dosMaxCumul As New List(Of Integer)
+        Dim dossardsVus As New List(Of Integer)
         For Each rowDG As DataRow In FrmMainTrophées.DTClass.Rows
             If rowDG(FrmMainTrophées.colClassDosOriginalToujoursIdem) IsNot DBNull.Value AndAlso Not CBool(rowDG(FrmMainTrophées.colClassDosOriginalToujoursIdem)) Then
                 estTropheeConstantSurDossards = False
@@ -1077,11 +1077,11 @@ Module ModRoutinesTrophées
                         estTropheeConstantSurDossards = False
                         Exit For
                     Else
-                        If dosMaxCumul.Contains(dos) Then
+                        If dossardsVus.Contains(dos) Then
                             estTropheeConstantSurDossards = False
                             Exit For
                         Else
-                            dosMaxCumul.Add(dos)
+                            dossardsVus.Add(dos)
                         End If
                     End If
                 End If
@@ -1151,8 +1151,8 @@ Module ModRoutinesTrophées
             tel = drClass(FrmMainTrophées.colClassTel).ToString
             email = drClass(FrmMainTrophées.colClassEmail).ToString
 
-            If tel IsNot Nothing AndAlso tel.Length > 0 Then classementClax &= " tl=""" & ChaîneValeurXML(tel.ToString) & """"
-            If email IsNot Nothing AndAlso email.Length > 0 Then classementClax &= " e=""" & ChaîneValeurXML(email.ToString) & """"
+            If tel IsNot Nothing AndAlso tel.Length > 0 Then classementClax &= " tl=""" & ChaîneValeurXML(tel) & """"
+            If email IsNot Nothing AndAlso email.Length > 0 Then classementClax &= " e=""" & ChaîneValeurXML(email) & """"
 
             If Trophée.optionConserverCoursesConcurrents Then
                 classementClax &= " p=""" & ChaîneValeurXML(drClass(FrmMainTrophées.colClassParcours).ToString) & """"
@@ -1165,11 +1165,11 @@ Module ModRoutinesTrophées
             End If
 
             'Résultats de chaque épreuve
-            Dim indCoureurCurrent As Integer = 0
+            Dim indEpreuve As Integer = 0
             For Each epre As TEpreuveTrophée In Trophée.Epreuves
                 ' The race value is the grid text, for example "18 (3)".
-                classementClax &= " ip" & epre.indInfoPersoColonnePointsDeLEpreuveDansClaxTrophéeFinal.ToString() & "=""" & ChaîneValeurXML(drClass("Epr" & indCoureurCurrent).ToString) & """"
-                indCoureurCurrent += 1
+                classementClax &= " ip" & epre.indInfoPersoColonnePointsDeLEpreuveDansClaxTrophéeFinal.ToString() & "=""" & ChaîneValeurXML(drClass("Epr" & indEpreuve).ToString) & """"
+                indEpreuve += 1
             Next
 
             'Catégorie 2
@@ -1231,11 +1231,11 @@ Module ModRoutinesTrophées
         ' each R's running number equal to the matching E's number. When bibs are constant,
         ' both sides use the stored bib instead.
         dosOriginal = 1
-        Dim ColOrign As DataColumn
+        Dim colRésultat As DataColumn
         If Trophée.optionSommeTemps Then
-            ColOrign = FrmMainTrophées.colClassSommeTemps
+            colRésultat = FrmMainTrophées.colClassSommeTemps
         Else
-            ColOrign = FrmMainTrophées.colClassTotal
+            colRésultat = FrmMainTrophées.colClassTotal
         End If
         For Each drClass As DataRow In FrmMainTrophées.DTClass.Rows
             If estTropheeConstantSurDossards Then
@@ -1243,7 +1243,7 @@ Module ModRoutinesTrophées
             End If
 
             ' "t" is the time sum in time mode, otherwise the total points.
-            classement &= "<R d=""" & dosOriginal.ToString & """ t=""" & drClass(ColOrign).ToString & """ />"
+            classement &= "<R d=""" & dosOriginal.ToString & """ t=""" & drClass(colRésultat).ToString & """ />"
 
             dosOriginal += 1
         Next
@@ -1402,50 +1402,50 @@ Module ModRoutinesTrophées
             End If
 
             'Classement
-            Dim nodCase = docGlob.CreateElement("Classement")
+            Dim nodClassement = docGlob.CreateElement("Classement")
 
             For Each dr As DataRow In FrmMainTrophées.DTClass.Rows
-                Dim nodej = docGlob.CreateElement("R")
-                nodej.SetAttribute("NP", dr(FrmMainTrophées.colClassNomPrénom).ToString)
-                nodej.SetAttribute("Tot", dr(FrmMainTrophées.colClassTotal).ToString)
-                If dr(FrmMainTrophées.colClassSommeTemps).ToString.Length > 0 Then nodej.SetAttribute("st", dr(FrmMainTrophées.colClassSommeTemps).ToString)
-                nodej.SetAttribute("nbp", dr(FrmMainTrophées.colClassNbParticipations).ToString)
-                If dr(FrmMainTrophées.colClassCatégorie).ToString <> "" Then nodej.SetAttribute("c", dr(FrmMainTrophées.colClassCatégorie).ToString)
-                If dr(FrmMainTrophées.colClassSexe).ToString <> "" Then nodej.SetAttribute("x", dr(FrmMainTrophées.colClassSexe).ToString)
-                If dr(FrmMainTrophées.colClassAdresse).ToString <> "" Then nodej.SetAttribute("ad", dr(FrmMainTrophées.colClassAdresse).ToString)
-                If dr(FrmMainTrophées.colClassTel).ToString <> "" Then nodej.SetAttribute("tl", dr(FrmMainTrophées.colClassTel).ToString)
-                If dr(FrmMainTrophées.colClassEmail).ToString <> "" Then nodej.SetAttribute("e", dr(FrmMainTrophées.colClassEmail).ToString)
-                If dr(FrmMainTrophées.colClassLicence).ToString <> "" Then nodej.SetAttribute("l", dr(FrmMainTrophées.colClassLicence).ToString)
-                If dr(FrmMainTrophées.colClassNumUCI).ToString <> "" Then nodej.SetAttribute("l2", dr(FrmMainTrophées.colClassNumUCI).ToString)
-                If dr(FrmMainTrophées.colClassInfoPersoFusion).ToString <> "" Then nodej.SetAttribute("ipf", dr(FrmMainTrophées.colClassInfoPersoFusion).ToString)
-                If dr(FrmMainTrophées.colClassClub).ToString <> "" Then nodej.SetAttribute("cl", dr(FrmMainTrophées.colClassClub).ToString)
-                If dr(FrmMainTrophées.colClassAnnée).ToString <> "" Then nodej.SetAttribute("a", dr(FrmMainTrophées.colClassAnnée).ToString)
-                If dr(FrmMainTrophées.colClassCatégorie2).ToString <> "" Then nodej.SetAttribute("ca2", dr(FrmMainTrophées.colClassCatégorie2).ToString)
-                If dr(FrmMainTrophées.colClassNationalité).ToString <> "" Then nodej.SetAttribute("na", dr(FrmMainTrophées.colClassNationalité).ToString)
-                If dr(FrmMainTrophées.colClassDosReel).ToString <> "" Then nodej.SetAttribute("v", dr(FrmMainTrophées.colClassDosReel).ToString)
+                Dim nodCoureur = docGlob.CreateElement("R")
+                nodCoureur.SetAttribute("NP", dr(FrmMainTrophées.colClassNomPrénom).ToString)
+                nodCoureur.SetAttribute("Tot", dr(FrmMainTrophées.colClassTotal).ToString)
+                If dr(FrmMainTrophées.colClassSommeTemps).ToString.Length > 0 Then nodCoureur.SetAttribute("st", dr(FrmMainTrophées.colClassSommeTemps).ToString)
+                nodCoureur.SetAttribute("nbp", dr(FrmMainTrophées.colClassNbParticipations).ToString)
+                If dr(FrmMainTrophées.colClassCatégorie).ToString <> "" Then nodCoureur.SetAttribute("c", dr(FrmMainTrophées.colClassCatégorie).ToString)
+                If dr(FrmMainTrophées.colClassSexe).ToString <> "" Then nodCoureur.SetAttribute("x", dr(FrmMainTrophées.colClassSexe).ToString)
+                If dr(FrmMainTrophées.colClassAdresse).ToString <> "" Then nodCoureur.SetAttribute("ad", dr(FrmMainTrophées.colClassAdresse).ToString)
+                If dr(FrmMainTrophées.colClassTel).ToString <> "" Then nodCoureur.SetAttribute("tl", dr(FrmMainTrophées.colClassTel).ToString)
+                If dr(FrmMainTrophées.colClassEmail).ToString <> "" Then nodCoureur.SetAttribute("e", dr(FrmMainTrophées.colClassEmail).ToString)
+                If dr(FrmMainTrophées.colClassLicence).ToString <> "" Then nodCoureur.SetAttribute("l", dr(FrmMainTrophées.colClassLicence).ToString)
+                If dr(FrmMainTrophées.colClassNumUCI).ToString <> "" Then nodCoureur.SetAttribute("l2", dr(FrmMainTrophées.colClassNumUCI).ToString)
+                If dr(FrmMainTrophées.colClassInfoPersoFusion).ToString <> "" Then nodCoureur.SetAttribute("ipf", dr(FrmMainTrophées.colClassInfoPersoFusion).ToString)
+                If dr(FrmMainTrophées.colClassClub).ToString <> "" Then nodCoureur.SetAttribute("cl", dr(FrmMainTrophées.colClassClub).ToString)
+                If dr(FrmMainTrophées.colClassAnnée).ToString <> "" Then nodCoureur.SetAttribute("a", dr(FrmMainTrophées.colClassAnnée).ToString)
+                If dr(FrmMainTrophées.colClassCatégorie2).ToString <> "" Then nodCoureur.SetAttribute("ca2", dr(FrmMainTrophées.colClassCatégorie2).ToString)
+                If dr(FrmMainTrophées.colClassNationalité).ToString <> "" Then nodCoureur.SetAttribute("na", dr(FrmMainTrophées.colClassNationalité).ToString)
+                If dr(FrmMainTrophées.colClassDosReel).ToString <> "" Then nodCoureur.SetAttribute("v", dr(FrmMainTrophées.colClassDosReel).ToString)
                 'Dossard d'origine (si constant sur tout le trophée)
                 If dr(FrmMainTrophées.colClassDosOriginalToujoursIdem) IsNot DBNull.Value Then
                     If CBool(dr(FrmMainTrophées.colClassDosOriginalToujoursIdem)) Then
-                        nodej.SetAttribute("do", dr(FrmMainTrophées.colClassDossardOriginal).ToString)
-                        nodej.SetAttribute("dok", "1")
+                        nodCoureur.SetAttribute("do", dr(FrmMainTrophées.colClassDossardOriginal).ToString)
+                        nodCoureur.SetAttribute("dok", "1")
                     End If
                 End If
 
-                If dr(FrmMainTrophées.colClassParcours).ToString <> "" Then nodej.SetAttribute("p", dr(FrmMainTrophées.colClassParcours).ToString)
-                If dr(FrmMainTrophées.colClassBonus).ToString <> "" Then nodej.SetAttribute("bn", dr(FrmMainTrophées.colClassBonus).ToString)
+                If dr(FrmMainTrophées.colClassParcours).ToString <> "" Then nodCoureur.SetAttribute("p", dr(FrmMainTrophées.colClassParcours).ToString)
+                If dr(FrmMainTrophées.colClassBonus).ToString <> "" Then nodCoureur.SetAttribute("bn", dr(FrmMainTrophées.colClassBonus).ToString)
 
                 'Sauvegarde des colonnes d'épreuves
                 For i As Integer = FrmMainTrophées.DTClass.Columns.Count - 1 To 0 Step -1
                     If FrmMainTrophées.DTClass.Columns(i).ColumnName.StartsWith("Epr") Then
-                        nodej.SetAttribute(FrmMainTrophées.DTClass.Columns(i).ColumnName, dr(FrmMainTrophées.DTClass.Columns(i).ColumnName).ToString)
+                        nodCoureur.SetAttribute(FrmMainTrophées.DTClass.Columns(i).ColumnName, dr(FrmMainTrophées.DTClass.Columns(i).ColumnName).ToString)
                     End If
                 Next
 
-                nodCase.AppendChild(nodej)
+                nodClassement.AppendChild(nodCoureur)
 
             Next
 
-            nodTh.AppendChild(nodCase)
+            nodTh.AppendChild(nodClassement)
 
             docGlob.AppendChild(nodTh)
 
@@ -1547,9 +1547,7 @@ Module ModRoutinesTrophées
                             Dim tblparc() As String
                             tblparc = listeParcours.Split("§"c)
                             For ind As Integer = 0 To tblparc.Length - 1
-                                Dim parc As String
-                                parc = tblparc(ind)
-                                epr.courses.Add(parc)
+                                epr.courses.Add(tblparc(ind))
                             Next
                         End If
 
@@ -1569,14 +1567,14 @@ Module ModRoutinesTrophées
                         'Colonnes des épreuves
                         FrmMainTrophées.InitDataSetColonnesEpreuves()
 
-                        Dim posCol As Integer
+                        Dim rang As Integer
 
                         'Ajout des lignes
-                        posCol = 1
+                        rang = 1
                         For Each nodeCoureur As XmlElement In nodeCl.ChildNodes
 
                             Dim drClass As DataRow = FrmMainTrophées.DTClass.NewRow()
-                            drClass.Item(FrmMainTrophées.colClassRang) = posCol
+                            drClass.Item(FrmMainTrophées.colClassRang) = rang
                             drClass(FrmMainTrophées.colClassNomPrénom) = nodeCoureur.GetAttribute("NP")
                             drClass(FrmMainTrophées.colClassCatégorie) = nodeCoureur.GetAttribute("c")
                             drClass(FrmMainTrophées.colClassParcours) = nodeCoureur.GetAttribute("p")
@@ -1624,7 +1622,7 @@ Module ModRoutinesTrophées
 
                             FrmMainTrophées.DTClass.Rows.Add(drClass)
 
-                            posCol += 1
+                            rang += 1
 
                         Next
 

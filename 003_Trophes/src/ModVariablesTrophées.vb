@@ -34,7 +34,8 @@ Public Module ModVariablesTrophées
         abandon
         disqualifie
         attendu
-    End Enum : Public Structure TCoureur
+    End Enum
+    Public Structure TCoureur
 
         'Données coureur.
         Public cléComparaison As String
@@ -64,7 +65,7 @@ Public Module ModVariablesTrophées
         Public bonusPoints As Integer
         Public sommeTemps As String
         Public dossardOriginal As Integer 'On gère la plus vieille version de dossard (ex : pour coureur avec pleins de changements de dossard...).
-        Public dossardOriginalPasToujoursIdentique As Boolean 'Sursaute pour savoir que les dossards changent tout le temps dans le trophée.
+        Public dossardOriginalPasToujoursIdentique As Boolean 'Sert à savoir que les dossards changent tout le temps dans le trophée.
 
         ''' <summary>
         ''' Use this constructor rather than the default one. The default leaves places, points,
@@ -116,7 +117,8 @@ Public Module ModVariablesTrophées
         Public typeIncohérence As eTypeIncohérenceDonnées
         Public cléFusionIndividu As String
 
-    End Structure : Public Class TTrophée 'Ne mettre de variable globale ici, cf. Module Init Variables dans Methodes.
+    End Structure
+    Public Class TTrophée 'Ne mettre de variable globale ici, cf. Module Init Variables dans Methodes.
         Public Nom As String
         Public cléFusionIndividus As eCléFusionIndividus
         Public infoPersoCléFusion As String
@@ -209,7 +211,8 @@ Public Module ModVariablesTrophées
             End Get
         End Property
 
-    End Class : Public Class TEpreuveTrophée
+    End Class
+    Public Class TEpreuveTrophée
 
         Public chemin As String
         Public points As String
@@ -274,7 +277,8 @@ Public Module ModVariablesTrophées
             Catch ex As Exception
                 'Le plus souvent, rien à faire ; seule l'init de l'interface remontera l'erreur si c'est un fichier invalide.
             End Try
-        End Sub : Public ReadOnly Property Nom As String
+        End Sub
+        Public ReadOnly Property Nom As String
             Get
                 ' After a successful load, GetAttribute has set a non-Nothing value even when the
                 ' attribute is absent. The fallbacks apply only when nothing was ever loaded.
@@ -298,16 +302,19 @@ Public Module ModVariablesTrophées
             nomPub = ""
             ' chemin must be assigned before this call, since loading reads it.
             InitDonnées()
-        End Sub : End Class
+        End Sub
+    End Class
 
     Public Structure TInfoPersoEpreuve
         Public nom As String
         Public id As Integer
         Public typeDonnée As Integer
         Public publiée As Boolean
-    End Structure : Public Structure TRèglesParcours
+    End Structure
+    Public Structure TRèglesParcours
         Public intitulé As String : Public points As String 'Externalisation de ces variables sur les données de l'ensemble page Parcours et page Options.
-    End Structure : Public Class TEpreuve
+    End Structure
+    Public Class TEpreuve
         Public libelleEtapes As Integer
         Public indEtapeChargée As Integer
         Public nbEtapes As Integer
@@ -315,6 +322,8 @@ Public Module ModVariablesTrophées
         Public prochainPartant As Integer
         Public Coureurs As DataTable
         Public APoints As Boolean
-    End Class : Public Epreuve As New TEpreuve : Public Trophée As New TTrophée("")
+    End Class
+    Public Epreuve As New TEpreuve
+    Public Trophée As New TTrophée("")
 
 End Module
