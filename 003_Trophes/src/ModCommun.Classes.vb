@@ -322,7 +322,7 @@ Partial Public Module ModCommun
             '([∆] Co-existence du tri sur les propositions et l'épreuve)
             'Si c'est la catégorie d'épreuves modifiée et qu'elle est affichée en même temps que les propositions, alors
             'on "laisse" cette épreuvbe au même "endroit" (ie en haut donc au 1er indice) car elle dit être au dessus des propositions; donc lorsqu'on remonte ou descend une proposition "à 0" (ie juste en dessous de la catégorie dans ce cas) avec qu'ltle elle reste en place à 0 et la proposition passe juste en dessous de la catégorie. (et ainsi de suite).
-            Collection.Insert(IIf(targetRow < sourceRow, targetRow, targetRow), CType(sourceObj, TypeObjet))
+            Collection.Insert(targetRow, sourceObj)
 
             ' Raised after the list is reordered but before the caller refreshes the grid, so
             ' handlers see the new order while the grid still shows the old one.

@@ -312,13 +312,13 @@ Partial Public Module ModCommun
 #Region "MêmeTemps"
 
     Public Function MêmeTemps(temps1 As String, temps2 As String) As Boolean
-        Dim mm1 As Boolean = temps1.Length > 15 AndAlso temps1.Chars(8) = "D"c
-        Dim mm2 As Boolean = temps2.Length > 15 AndAlso temps2.Chars(8) = "D"c
+        Dim avecDate1 As Boolean = temps1.Length > 15 AndAlso temps1.Chars(8) = "D"c
+        Dim avecDate2 As Boolean = temps2.Length > 15 AndAlso temps2.Chars(8) = "D"c
         ' Dates are stripped and never compared, so the same clock time on two different days
         ' counts as the same time.
-        If mm1 OrElse mm2 Then
-            Dim d1 As String = If(mm1, Left(temps1, 8), "")
-            Dim d2 As String = If(mm2, Left(temps2, 8), "")
+        If avecDate1 OrElse avecDate2 Then
+            Dim d1 As String = If(avecDate1, Left(temps1, 8), "")
+            Dim d2 As String = If(avecDate2, Left(temps2, 8), "")
             If d1.Length > 0 Then temps1 = Right(temps1, temps1.Length - 9)
             If d2.Length > 0 Then temps2 = Right(temps2, temps2.Length - 9)
         End If
@@ -354,11 +354,11 @@ Partial Public Module ModCommun
             ' The input is aligned on its minutes apostrophe, which sits at 1-based position 6 in
             ' the template. For example "34'56,7" has its apostrophe at 3, so it is written from
             ' position 4 and gives "00h34'56,700"; "1h23'45" is written from position 2.
-            Dim lTempsComplet As Integer = 6
+            Dim posApostropheModèle As Integer = 6
             Dim lTempsCopie As Integer = 12
             Dim position As Integer = 6
             If Mid(temps, position, 1) <> "'" Then position = temps.IndexOf("'") + 1
-            Dim posTempsComplet As Integer = lTempsComplet - position
+            Dim posTempsComplet As Integer = posApostropheModèle - position
             If posTempsComplet > 0 Then
                 Mid(TempsComplet, posTempsComplet + 1, lTempsCopie) = Mid(temps, 1, lTempsCopie)
             Else
@@ -382,8 +382,8 @@ Partial Public Module ModCommun
         Try
             ' Nothing or empty on either side gives an empty result rather than an error.
             If temps1 Is Nothing OrElse temps2 Is Nothing OrElse temps1.Length = 0 OrElse temps2.Length = 0 Then Return String.Empty
-            Dim memeDateD As Boolean = temps1.Length > 15 AndAlso temps1.Chars(8) = "D"c AndAlso temps2.Length > 15 AndAlso temps2.Chars(8) = "D"c
-            If memeDateD Then
+            Dim deuxAvecDate As Boolean = temps1.Length > 15 AndAlso temps1.Chars(8) = "D"c AndAlso temps2.Length > 15 AndAlso temps2.Chars(8) = "D"c
+            If deuxAvecDate Then
                 Dim bonneDate As Boolean = True
                 ' The first eight characters are the date part of a "D"-prefixed time. Both must
                 ' match for the plain clock subtraction below.
@@ -395,11 +395,11 @@ Partial Public Module ModCommun
                     temps1 = temps1.Substring(9, temps1.Length - 9)
                     temps2 = temps2.Substring(9, temps2.Length - 9)
                 Else
-                    Dim date1 As Date = GetDateDepuisChaineTemps(temps1, #1/1/1850#)
-                    Dim date2 As Date = GetDateDepuisChaineTemps(temps2, #1/1/1850#)
+                    Dim date1 As Date = GetDateDepuisChaineTemps(temps1, cDateNulle)
+                    Dim date2 As Date = GetDateDepuisChaineTemps(temps2, cDateNulle)
                     Dim ts As TimeSpan = date1 - date2
                     ' Whole days of the difference count as 24 hours each. Both dates are parsed
-                    ' with 1/1/1850 as the default.
+                    ' with cDateNulle as the default.
                     Return FormateTemps(ts.Days * 24 + ts.Hours, ts.Minutes, ts.Seconds, -1, ts.Milliseconds)
                 End If
             Else
@@ -407,12 +407,12 @@ Partial Public Module ModCommun
                     Then
                     ' Only the side containing a "D" loses its 9-character prefix, and the other
                     ' side is used as a duration.
-                    Dim memeDate1 As Boolean = temps1.IndexOf("D") > 0
-                    Dim memeDate2 As Boolean = temps2.IndexOf("D") > 0
-                    If memeDate1 AndAlso Not memeDate2 Then
+                    Dim avecDate1 As Boolean = temps1.IndexOf("D") > 0
+                    Dim avecDate2 As Boolean = temps2.IndexOf("D") > 0
+                    If avecDate1 AndAlso Not avecDate2 Then
                         ' On soustrait une date à une durée (çà ne devrait pas se  passer mais passons)
                         temps1 = temps1.Substring(9, temps1.Length - 9)
-                    ElseIf Not memeDate1 AndAlso memeDate2 Then
+                    ElseIf Not avecDate1 AndAlso avecDate2 Then
                         ' On soustrait une durée à une date (çà ne devrait pas se  passer mais passons)
                         temps2 = temps2.Substring(9, temps2.Length - 9)
                     End If

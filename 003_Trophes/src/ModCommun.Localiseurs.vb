@@ -7,8 +7,8 @@ Partial Public Module ModCommun
 
 	<Obfuscation(Exclude:=True)>
 	Public Class ChainePlusVal
-		Public Sub New(id As String, valeur As Integer)
-			Me.libellé = id
+		Public Sub New(libellé As String, valeur As Integer)
+			Me.libellé = libellé
 			Me.valeur = valeur
 		End Sub
 		Public Overrides Function ToString() As String
@@ -70,8 +70,7 @@ Partial Public Module ModCommun
 		Public Sub FromListeSvg(s As String)
 			Clear()
 			If s Is Nothing OrElse s.Trim.Length = 0 Then Exit Sub
-			Dim tb() As String = s.Split(New Char() {","c})
-			For Each e In tb
+			For Each e In s.Split(New Char() {","c})
 				Add(CType(CInt(e), eCritèresDépartagementClassement))
 			Next
 		End Sub
@@ -241,15 +240,15 @@ Partial Public Module ModCommun
 			Return headerString
 		End If
 		Dim builder As System.Text.StringBuilder = New System.Text.StringBuilder
-		For tel As Integer = 0 To headerString.Length - 1
-			Dim asciiValue As Integer = Asc(headerString(tel))
+		For i As Integer = 0 To headerString.Length - 1
+			Dim asciiValue As Integer = Asc(headerString(i))
 
 			If asciiValue < 32 AndAlso asciiValue <> 9 _
 					OrElse asciiValue = 127 Then
 				' control char -- percent encode it
 				builder.Append(String.Format("%{0:x2}", asciiValue))
 			Else
-				builder.Append(headerString(tel))
+				builder.Append(headerString(i))
 			End If
 		Next
 		Return builder.ToString()

@@ -26,25 +26,22 @@ Partial Module ModCommun
         ' 3.5 gives 4, not the truncated part.
         Dim iValeur As Integer = valeur
         Dim nbDec As Integer = 0
-        Dim valeurNbDec As Single = valeur
-        Dim puissance10 As Integer = 0
-        Dim tPuissance As Decimal
+        Dim iValeurNbDec As Integer = 0
+        Dim tDécimales As Decimal
 
         If Math.Truncate(valeur) = valeur Then
         Else
             ' Fractional part scaled by 10 until whole: 2.25 gives 0.25 × 10 = 2.5, then 25, so
-            ' puissance10 = 25 and nbDec = 2. Whole values skip this and keep 0. The Decimal keeps
+            ' iValeurNbDec = 25 and nbDec = 2. Whole values skip this and keep 0. The Decimal keeps
             ' the digits as shown: 5.2 gives 2.
-            tPuissance = (CDec(valeur) - Math.Truncate(CDec(valeur))) * 10
+            tDécimales = (CDec(valeur) - Math.Truncate(CDec(valeur))) * 10
             nbDec = 1
-            Do While Not Math.Truncate(tPuissance) = tPuissance
-                tPuissance *= 10
+            Do While Not Math.Truncate(tDécimales) = tDécimales
+                tDécimales *= 10
                 nbDec += 1
             Loop
-            puissance10 = tPuissance
+            iValeurNbDec = tDécimales
         End If
-
-        Dim iValeurNbDec As Integer = puissance10 'integer decimal return, for instance for 5.2 : 2
 
         '--------------------------------------------------
 
@@ -82,7 +79,7 @@ Partial Module ModCommun
                     Case SélecteurICU.one
                         Return iValeur = 1 AndAlso nbDec = 0
                     Case SélecteurICU.few
-                        Return Not (nbDec = 0 AndAlso valeurNbDec <> 0) OrElse (valeurNbDec <> 1 AndAlso EstDansIntervalleCompris(valeurNbDec Mod 100, 1, 19))
+                        Return Not (nbDec = 0 AndAlso valeur <> 0) OrElse (valeur <> 1 AndAlso EstDansIntervalleCompris(valeur Mod 100, 1, 19))
                 End Select
 
             Case "sr", "hr", "bs", "sh"
@@ -109,9 +106,9 @@ Partial Module ModCommun
             Case "lt"
                 Select Case sélecteur
                     Case SélecteurICU.one
-                        Return valeurNbDec Mod 10 = 1 AndAlso Not EstDansIntervalleCompris(valeurNbDec Mod 100, 11, 19)
+                        Return valeur Mod 10 = 1 AndAlso Not EstDansIntervalleCompris(valeur Mod 100, 11, 19)
                     Case SélecteurICU.few
-                        Return EstDansIntervalleCompris(valeurNbDec Mod 10, 2, 9) AndAlso Not EstDansIntervalleCompris(valeurNbDec Mod 100, 11, 19)
+                        Return EstDansIntervalleCompris(valeur Mod 10, 2, 9) AndAlso Not EstDansIntervalleCompris(valeur Mod 100, 11, 19)
                     Case SélecteurICU.many
                         Return iValeurNbDec <> 0
                 End Select
@@ -124,7 +121,7 @@ Partial Module ModCommun
                     Case SélecteurICU.two
                         Return iValeur = 2 AndAlso nbDec = 0
                     Case SélecteurICU.many
-                        Return nbDec = 0 AndAlso Not EstDansIntervalleCompris(valeurNbDec, 0, 10) AndAlso valeurNbDec Mod 10 = 0
+                        Return nbDec = 0 AndAlso Not EstDansIntervalleCompris(valeur, 0, 10) AndAlso valeur Mod 10 = 0
                 End Select
 
             ' Mod on Single keeps the fraction: 105 gives 5 and falls in few, 111 gives 11 and
@@ -132,21 +129,21 @@ Partial Module ModCommun
             Case "ar", "ars"
                 Select Case sélecteur
                     Case SélecteurICU.zero
-                        Return valeurNbDec = 0
+                        Return valeur = 0
                     Case SélecteurICU.one
-                        Return valeurNbDec = 1
+                        Return valeur = 1
                     Case SélecteurICU.two
-                        Return valeurNbDec = 2
+                        Return valeur = 2
                     Case SélecteurICU.few
-                        Return EstDansIntervalleCompris(valeurNbDec Mod 100, 3, 10)
+                        Return EstDansIntervalleCompris(valeur Mod 100, 3, 10)
                     Case SélecteurICU.many
-                        Return EstDansIntervalleCompris(valeurNbDec Mod 100, 11, 99)
+                        Return EstDansIntervalleCompris(valeur Mod 100, 11, 99)
                 End Select
 
             Case "is"
                 Select Case sélecteur
                     Case SélecteurICU.one
-                        Return (puissance10 = 0 AndAlso iValeur Mod 10 = 1 AndAlso Not iValeur Mod 100 = 11) OrElse puissance10 <> 0
+                        Return (iValeurNbDec = 0 AndAlso iValeur Mod 10 = 1 AndAlso Not iValeur Mod 100 = 11) OrElse iValeurNbDec <> 0
                 End Select
 
             Case "mk"
@@ -158,11 +155,11 @@ Partial Module ModCommun
             Case "mt"
                 Select Case sélecteur
                     Case SélecteurICU.one
-                        Return valeurNbDec = 1
+                        Return valeur = 1
                     Case SélecteurICU.few
-                        Return valeurNbDec = 0 OrElse EstDansIntervalleCompris(valeurNbDec Mod 100, 2, 10)
+                        Return valeur = 0 OrElse EstDansIntervalleCompris(valeur Mod 100, 2, 10)
                     Case SélecteurICU.many
-                        Return EstDansIntervalleCompris(valeurNbDec Mod 100, 11, 19)
+                        Return EstDansIntervalleCompris(valeur Mod 100, 11, 19)
                 End Select
 
             ' Only the last two digits count: 101 is one, 102 is two.
@@ -195,9 +192,9 @@ Partial Module ModCommun
             Case "naq", "kw", "smn", "iu", "smj", "se", "smi", "sms", "sma"
                 Select Case sélecteur
                     Case SélecteurICU.one
-                        Return valeurNbDec = 1
+                        Return valeur = 1
                     Case SélecteurICU.two
-                        Return valeurNbDec = 2
+                        Return valeur = 2
                 End Select
 
         End Select
@@ -310,8 +307,7 @@ Partial Module ModCommun
                 If paramètres.Length = 1 Then
                     sRetour &= valeurVariable.ToString()
                 ElseIf Not paramètres.Length < 3 Then
-                    Dim iParamètre As Integer = 1
-                    Dim typeVariable As String = paramètres(iParamètre).Trim
+                    Dim typeVariable As String = paramètres(1).Trim
 
                     ' Rejoins every part from the first one after the type that holds "{" up to
                     ' the last. For "{n,plural,one{a, b} other{c}}" the parts are "n", "plural",
@@ -360,7 +356,7 @@ Partial Module ModCommun
                         ' no leading digits gives 0.
                         Dim valeurAvecNbDecimaux As Single = Val(valeurVariable)
 
-                        Dim newTextRestantàTraiter As String = ""
+                        Dim texteChoisi As String = ""
                         ' Clauses are tried in written order and the first "=N" or keyword that
                         ' matches wins, so exact values must come before keywords that would also
                         ' match them.
@@ -368,7 +364,7 @@ Partial Module ModCommun
                             If listeValeursPossibles(idSélecteur).Trim.StartsWith("=") Then
                                 'numeric
                                 If valeurAvecNbDecimaux = CSng(Val(listeValeursPossibles(idSélecteur).Trim.Replace("=", ""))) Then
-                                    newTextRestantàTraiter = listeValeursPossibles(idSélecteur + 1)
+                                    texteChoisi = listeValeursPossibles(idSélecteur + 1)
                                     Exit For
                                 End If
                             Else
@@ -378,33 +374,33 @@ Partial Module ModCommun
                                     Case "zero", "none"
                                         'zero, one, two, few, many, other
                                         If ICUValeurEstSélecteur(SélecteurICU.zero, valeurAvecNbDecimaux, idLangue) Then
-                                            newTextRestantàTraiter = listeValeursPossibles(idSélecteur + 1)
+                                            texteChoisi = listeValeursPossibles(idSélecteur + 1)
                                             Exit For
                                         End If
                                     Case "one"
                                         If ICUValeurEstSélecteur(SélecteurICU.one, valeurAvecNbDecimaux, idLangue) Then
-                                            newTextRestantàTraiter = listeValeursPossibles(idSélecteur + 1)
+                                            texteChoisi = listeValeursPossibles(idSélecteur + 1)
                                             Exit For
                                         End If
                                     Case "two"
                                         If ICUValeurEstSélecteur(SélecteurICU.two, valeurAvecNbDecimaux, idLangue) Then
-                                            newTextRestantàTraiter = listeValeursPossibles(idSélecteur + 1)
+                                            texteChoisi = listeValeursPossibles(idSélecteur + 1)
                                             Exit For
                                         End If
                                     Case "few"
                                         If ICUValeurEstSélecteur(SélecteurICU.few, valeurAvecNbDecimaux, idLangue) Then
-                                            newTextRestantàTraiter = listeValeursPossibles(idSélecteur + 1)
+                                            texteChoisi = listeValeursPossibles(idSélecteur + 1)
                                             Exit For
                                         End If
                                     Case "many"
                                         If ICUValeurEstSélecteur(SélecteurICU.many, valeurAvecNbDecimaux, idLangue) Then
-                                            newTextRestantàTraiter = listeValeursPossibles(idSélecteur + 1)
+                                            texteChoisi = listeValeursPossibles(idSélecteur + 1)
                                             Exit For
                                         End If
                                     ' "other" stores its text but keeps looping, so a later
                                     ' matching clause still replaces it; it only acts as fallback.
                                     Case "other"
-                                        newTextRestantàTraiter = listeValeursPossibles(idSélecteur + 1)
+                                        texteChoisi = listeValeursPossibles(idSélecteur + 1)
                                 End Select
 
                             End If
@@ -413,7 +409,7 @@ Partial Module ModCommun
 
                         ' Every unescaped "#" in the chosen text becomes the value as passed, not
                         ' the rounded or parsed number.
-                        sRetour &= newTextRestantàTraiter.Replace("#", valeurVariable.ToString)
+                        sRetour &= texteChoisi.Replace("#", valeurVariable.ToString)
 
                     End If
 
@@ -627,19 +623,19 @@ Partial Module ModCommun
             If headers IsNot Nothing AndAlso headers.Length > 0 Then
                 ' Each non-blank CRLF-separated line must be a complete "Name: value" header, as
                 ' WebHeaderCollection.Add expects.
-                For Each ligneHeadeRAAvecDeuxInfo As String In Split(headers, vbCrLf)
-                    If ligneHeadeRAAvecDeuxInfo.Trim.Length > 0 Then
-                        wc.Headers.Add(ligneHeadeRAAvecDeuxInfo)
+                For Each ligneHeader As String In Split(headers, vbCrLf)
+                    If ligneHeader.Trim.Length > 0 Then
+                        wc.Headers.Add(ligneHeader)
                     End If
-                Next ligneHeadeRAAvecDeuxInfo
+                Next ligneHeader
             End If
 
             If callback Is Nothing Then
                 If dataPOST IsNot Nothing Then
                     ' The POST body uses the system's default ANSI code page.
-                    Dim dataByteTIE As Byte() = Encoding.Default.GetBytes(dataPOST)
-                    Dim resDataByteTIE As Byte() = wc.UploadData(adresse, "POST", dataByteTIE)
-                    System.IO.File.WriteAllBytes(cheminSvg, resDataByteTIE)
+                    Dim octetsPOST As Byte() = Encoding.Default.GetBytes(dataPOST)
+                    Dim octetsRéponse As Byte() = wc.UploadData(adresse, "POST", octetsPOST)
+                    System.IO.File.WriteAllBytes(cheminSvg, octetsRéponse)
                 Else
                     wc.DownloadFile(adresse, cheminSvg)
                 End If

@@ -10,8 +10,8 @@ Partial Public Module ModCommun
     ''' retourne Vrai si temps1 supérieur à temps2
     ''' </summary>
     Function CompTemps(ByVal temps1 As String, ByVal temps2 As String, Optional ByVal DeuxTempsGarantisNumériques As Boolean = False) As Boolean
-        Dim i As Integer, hh As Integer, mm As Integer, ss As Integer, centi As Integer
-        Dim hh2 As Integer, mm2 As Integer, ss2 As Integer, centi2 As Integer
+        Dim i As Integer, hh As Integer, mm As Integer, ss As Integer, millièmes As Integer
+        Dim hh2 As Integer, mm2 As Integer, ss2 As Integer, millièmes2 As Integer
         Dim j As Integer
 
         Try
@@ -100,7 +100,7 @@ Partial Public Module ModCommun
                 While t.Length < 3
                     t = t & "0"
                 End While
-                centi = Val(t)
+                millièmes = Val(t)
             End If
             j = 8 : If temps2.Chars(j) <> ","c Then j = temps2.IndexOf(",")
             If j <> -1 Then
@@ -108,10 +108,10 @@ Partial Public Module ModCommun
                 While t.Length < 3
                     t = t & "0"
                 End While
-                centi2 = Val(t)
+                millièmes2 = Val(t)
             End If
-            If centi2 < centi Then Return True
-            If centi < centi2 Then Return False
+            If millièmes2 < millièmes Then Return True
+            If millièmes < millièmes2 Then Return False
             ' Equal times are not greater, so this returns False.
             Return False
 
@@ -292,7 +292,7 @@ Partial Public Module ModCommun
         If sansLaDate Then
             res = FormateTemps(dt.Hour, dt.Minute, dt.Second)
         Else
-            res = dt.ToString("yyyyMMdd") & "D" & FormateTemps(dt.Hour, dt.Minute, dt.Second)
+            res = dt.ToString("yyyyMMdd") & cSéparateurDateHeure & FormateTemps(dt.Hour, dt.Minute, dt.Second)
         End If
         ' Milliseconds are added only when nonzero, so an exact second has no comma part.
         ' 2017-05-28 09:05:03.045 gives "20170528D09h05'03,045".
@@ -319,7 +319,7 @@ Partial Public Module ModCommun
         If sansLaDate Then
             res = FormateTemps(dt.Hour, dt.Minute, dt.Second)
         Else
-            res = dt.ToString("yyyyMMdd") & "D" & FormateTemps(dt.Hour, dt.Minute, dt.Second)
+            res = dt.ToString("yyyyMMdd") & cSéparateurDateHeure & FormateTemps(dt.Hour, dt.Minute, dt.Second)
         End If
         If dt.Millisecond > 0 AndAlso avecMillièmes Then
             res = res & ","
@@ -346,11 +346,11 @@ Partial Public Module ModCommun
     ''' <param name="temps">chaine de temps de la forme : 20170528D01h02'03,990 ou 01h02'03,990 ou 01h02'03</param>
     ''' <param name="valeurDateJour">si la date n'est pas présente dans la chaine de temps, valeur de la date retournée , valeur actuelle si non passée</param>
     ''' <returns>date + heure extraite de la chaine de temps ou valeur nulle si l'extraction est impossible</returns>
-    Function GetDateDepuisChaineTemps(ByVal temps As String, Optional ByVal valeurDateJour As Date = #1/1/1850#) As Date
+    Function GetDateDepuisChaineTemps(ByVal temps As String, Optional ByVal valeurDateJour As Date = cDateNulle) As Date
         Try
             Dim jour As Integer, mois As Integer, an As Integer
-            ' #1/1/1850# marks "not given", so passing exactly that date falls back to today.
-            If valeurDateJour <> #1/1/1850# Then
+            ' cDateNulle marks "not given", so passing exactly that date falls back to today.
+            If valeurDateJour <> cDateNulle Then
                 jour = valeurDateJour.Day
                 mois = valeurDateJour.Month
                 an = valeurDateJour.Year
@@ -414,8 +414,7 @@ Partial Public Module ModCommun
             Dim s As Integer = Val(Mid(temps, p1 + 4, 2))
             ' The fraction is read as thousandths: ",9" gives 900 ms and ",99" gives 990 ms.
             Dim ms As Integer = Val(Left(Mid(temps, p1 + 7, 3) & "00", 3))
-            Dim res As New TimeSpan(0, h, m, s, ms)
-            Return res
+            Return New TimeSpan(0, h, m, s, ms)
         Catch ex As Exception
             Return Nothing
         End Try
@@ -469,12 +468,12 @@ Partial Public Module ModCommun
         ' then it filters out the diacritics. 
         ' The resultant string is then returned. 
         Dim output As New StringBuilder()
-        Dim sFormDKC As String
+        Dim sFormD As String
         ' FormD splits "é" into "e" plus a combining accent, and the accent is dropped. Letters
         ' with no decomposition stay as they are, and the result is not recomposed.
-        sFormDKC = s.Normalize(NormalizationForm.FormD)
-        For i As Integer = 0 To sFormDKC.Length - 1
-            Dim c As Char = sFormDKC(i)
+        sFormD = s.Normalize(NormalizationForm.FormD)
+        For i As Integer = 0 To sFormD.Length - 1
+            Dim c As Char = sFormD(i)
             If CharUnicodeInfo.GetUnicodeCategory(c) <> UnicodeCategory.NonSpacingMark Then
                 output.Append(c)
             End If
@@ -639,8 +638,7 @@ Partial Public Module ModCommun
     End Sub
 
     Function ContainsUnicodeCharacter(ByVal s As String) As Boolean
-        Dim input As Char() = s.ToCharArray()
-        For Each c As Char In input
+        For Each c As Char In s
             ' AscW gives the character's own code, whatever the current ANSI code page.
             If AscW(c) > 255 Then Return True
         Next

@@ -18,7 +18,7 @@ Partial Public Module ModCommun
         Dim TmpAdr As String = String.Empty
 
         Dim tmpPrefered As Boolean = False
-        Dim tmpStrPrefered As String = String.Empty
+        Dim premièreIPv4 As String = String.Empty
         Dim tmpStr192 As String = String.Empty
 
         Try
@@ -37,7 +37,7 @@ Partial Public Module ModCommun
                                             ' The first IPv4 address found is kept as the general
                                             ' fallback, while each 192.168 address found
                                             ' overwrites the previous one.
-                                            If tmpStrPrefered.Length = 0 Then tmpStrPrefered = tmpUniIpAddr.Address.ToString
+                                            If premièreIPv4.Length = 0 Then premièreIPv4 = tmpUniIpAddr.Address.ToString
                                             If tmpUniIpAddr.Address.ToString.StartsWith("192.168") Then tmpStr192 = tmpUniIpAddr.Address.ToString
                                         End If
                                     Catch ex As Exception
@@ -59,8 +59,8 @@ Partial Public Module ModCommun
                 Return TmpAdr
             ElseIf tmpStr192.Length > 0 Then
                 Return tmpStr192
-            ElseIf tmpStrPrefered.Length > 0 Then
-                Return tmpStrPrefered
+            ElseIf premièreIPv4.Length > 0 Then
+                Return premièreIPv4
             End If
             Return "127.0.0.1"
         Catch ex As Exception
@@ -74,37 +74,37 @@ Partial Public Module ModCommun
                 ' non-private IPv4 address, otherwise the last private one, or an empty string
                 ' when there is no IPv4 address. A failure here reaches the caller.
                 Dim tmpHost As System.Net.IPHostEntry = System.Net.Dns.GetHostEntry(Dns.GetHostName)
-                Dim tmp192 As String = ""
+                Dim ipPrivée As String = ""
                 For Each tmpIP As System.Net.IPAddress In tmpHost.AddressList
                     If tmpIP.AddressFamily = Net.Sockets.AddressFamily.InterNetwork Then
                         If IsPrivateIP(tmpIP.ToString) Then
-                            tmp192 = tmpIP.ToString()
+                            ipPrivée = tmpIP.ToString()
                         Else
                             Return tmpIP.ToString()
                         End If
                     End If
                 Next
-                Return tmp192
+                Return ipPrivée
             End If
         End Try
     End Function
 
     Private Function IsPrivateIP(CheckIP As String) As Boolean
         Try
-            Dim iRet As Boolean = False
+            Dim estPrivée As Boolean = False
             ' Only the first two octets are read, and text that is not a dotted number throws and
             ' yields False. Private means 10.x, 172.16 to 172.31, or 192.168.
-            Dim iA As Integer = CheckIP.Substring(0, CheckIP.IndexOf("."))
-            Dim iB As Integer = CheckIP.Split(New Char() {"."c})(1)
-            Select Case iA
+            Dim octet1 As Integer = CheckIP.Substring(0, CheckIP.IndexOf("."))
+            Dim octet2 As Integer = CheckIP.Split(New Char() {"."c})(1)
+            Select Case octet1
                 Case 10
-                    iRet = True
+                    estPrivée = True
                 Case 172
-                    If iB >= 16 And iB <= 31 Then iRet = True
+                    If octet2 >= 16 And octet2 <= 31 Then estPrivée = True
                 Case 192
-                    If iB = 168 Then iRet = True
+                    If octet2 = 168 Then estPrivée = True
             End Select
-            Return iRet
+            Return estPrivée
         Catch ex As Exception
         End Try
         Return False
@@ -175,10 +175,10 @@ Partial Public Module ModCommun
     ''' casseDéjàGérée is set, both texts are trimmed and upper-cased first, so case and outer
     ''' spaces are ignored.
     ''' </summary>
-    Public Function JaroWrinklerDistance(prmKeyword As String, prmCompareTo As String, Optional casseDéjàGérée As Boolean = False) As Double
+    Public Function JaroWinklerDistance(prmKeyword As String, prmCompareTo As String, Optional casseDéjàGérée As Boolean = False) As Double
         'https://fr.wikipedia.org/wiki/Similarité_de_Jaro_et_Jaro-Winkler 
-        Dim KeyLen As Integer
         Dim CmpLen As Integer
+        Dim KeyLen As Integer
         Dim curKeyPos As Integer
         Dim curCmpPos As Integer
         Dim FromPos As Integer
@@ -196,19 +196,17 @@ Partial Public Module ModCommun
         'first look if the substring can found with direct compare
         If InStr(1, prmCompareTo, prmKeyword) > 0 Then Return 1
 
-        ' KeyLen holds the length of prmCompareTo and CmpLen that of prmKeyword; the loop below
-        ' walks prmKeyword.
-        KeyLen = Len(prmCompareTo)
-        CmpLen = Len(prmKeyword)
-        If KeyLen < CmpLen Then
+        CmpLen = Len(prmCompareTo)
+        KeyLen = Len(prmKeyword)
+        If CmpLen < KeyLen Then
             ' Index is the match window radius: half the longer length minus one. Assigning the
             ' Double to an Integer rounds to even, so a longer length of 7 gives 2.5, stored as 2,
             ' and 9 gives 3.5, stored as 4.
-            Index = CmpLen / 2 - 1
-        Else
             Index = KeyLen / 2 - 1
+        Else
+            Index = CmpLen / 2 - 1
         End If
-        For curKeyPos = 1 To CmpLen
+        For curKeyPos = 1 To KeyLen
             'calculate interval to search
             'ToPos needs to calculated firt because of FromPos limitation to 1
             ToPos = curKeyPos + Index
@@ -249,7 +247,7 @@ Partial Public Module ModCommun
                 End If
             Next
             'calculate distance % same characters %
-            tmpRep = (NumCommonChars / CmpLen + NumCommonChars / KeyLen + _
+            tmpRep = (NumCommonChars / KeyLen + NumCommonChars / CmpLen + _
                       (NumCommonChars - NumTransChars) / NumCommonChars) / 3
             ' bonus points for SameMaxCount same characters
             If SameMaxCount > 0 Then
@@ -364,7 +362,7 @@ Partial Public Module ModCommun
             .StartPosition = FormStartPosition.CenterParent, .ShowInTaskbar = False, .ShowIcon = False, .FormBorderStyle = FormBorderStyle.FixedDialog,
             .Font = SystemFonts.MessageBoxFont, .MinimizeBox = False, .MaximizeBox = False,
             .Padding = New Padding(20, 20, 20, 10)}
-        Dim x As Integer = 20
+        Dim y As Integer = 20
         Dim counter As Integer = 0
         ' manipulation classique des fenêtres
         Dim radioButtons As New List(Of System.Windows.Forms.RadioButton)
@@ -372,11 +370,11 @@ Partial Public Module ModCommun
         Dim btnOK As DevExpress.XtraEditors.SimpleButton
 
         For Each s As String In options
-            Dim rb As New System.Windows.Forms.RadioButton() With {.Text = s, .Tag = counter, .AutoSize = True, .Left = 12, .Top = x, .Checked = counter = 0, .Padding = New Padding(10)}
+            Dim rb As New System.Windows.Forms.RadioButton() With {.Text = s, .Tag = counter, .AutoSize = True, .Left = 12, .Top = y, .Checked = counter = 0, .Padding = New Padding(10)}
             xtraFrmDialogue.Controls.Add(rb)
             radioButtons.Add(rb)
             ' Each radio button is placed at the Bottom of the previous one.
-            x = rb.Bottom
+            y = rb.Bottom
             counter += 1
         Next
 
@@ -385,7 +383,7 @@ Partial Public Module ModCommun
             .Text = ChargerChaîne(110),
             .Width = 75, .Height = 23,
             .Left = xtraFrmDialogue.ClientSize.Width - 180,
-            .Top = x + 16
+            .Top = y + 16
         }
         ' Setting DialogResult on the buttons makes them close the modal dialog with that result
         ' without a click handler.

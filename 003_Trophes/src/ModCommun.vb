@@ -261,7 +261,7 @@ Partial Public Module ModCommun
             Return Date.FromOADate(aDate)
         Catch ex As Exception
             Try
-                Dim SeparateurDecimaleDOS = My.Application.Culture.NumberFormat.NumberDecimalSeparator
+                Dim separateurDecimal = My.Application.Culture.NumberFormat.NumberDecimalSeparator
                 Dim separateurDeMillier = My.Application.Culture.NumberFormat.NumberGroupSeparator
 
                 ' A mark that appears more than once cannot be a decimal point, so every
@@ -280,7 +280,7 @@ Partial Public Module ModCommun
                 ' When exactly one mark is left, it is read as the decimal separator and the "¤"
                 ' marks as group separators, both in the current culture. This is only reached
                 ' when the plain conversion above fails.
-                Return Date.FromOADate(aDate.Replace(".", SeparateurDecimaleDOS).Replace(",", SeparateurDecimaleDOS).Replace("¤", separateurDeMillier))
+                Return Date.FromOADate(aDate.Replace(".", separateurDecimal).Replace(",", separateurDecimal).Replace("¤", separateurDeMillier))
             Catch
                 Return cDateNulle
             End Try
@@ -508,7 +508,7 @@ Partial Public Module ModCommun
             If idAjustementChaîne = -1 Then idAjustementChaîne = 0
 
             '===== Si on demande la traduction, voir qu'elle existe
-            If bTraduction AndAlso Traductions.ContainsKey(idAjustementChaîne + 500) Then valeur = Traductions(idAjustementChaîne + 500).ToString
+            If bTraduction AndAlso Traductions.ContainsKey(idAjustementChaîne + 500) Then valeur = Traductions(idAjustementChaîne + 500)
 
             '=== Si pas de traduction, remplacement d'après chaîne extérieure
             If valeur.Length = 0 Then

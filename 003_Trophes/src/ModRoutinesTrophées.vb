@@ -684,7 +684,7 @@ Module ModRoutinesTrophées
                     End If
 
                     'Noms proches
-                    bDoublon = tabName(0) <> tabNameRow(0) AndAlso tabName(1) <> tabNameRow(1) AndAlso LevenshteinDistance(nameRowPrenomNomComplet, .Item(j).cléComparaison) <= 3 AndAlso JaroWrinklerDistance(nameRowPrenomNomComplet, .Item(j).cléComparaison, True) > 0.8
+                    bDoublon = tabName(0) <> tabNameRow(0) AndAlso tabName(1) <> tabNameRow(1) AndAlso LevenshteinDistance(nameRowPrenomNomComplet, .Item(j).cléComparaison) <= 3 AndAlso JaroWinklerDistance(nameRowPrenomNomComplet, .Item(j).cléComparaison, True) > 0.8
 
                     'Un nom contenu dans l'autre
                     If Not bDoublon Then bDoublon = (nameRowPrenomNomComplet.Contains(.Item(j).cléComparaison) AndAlso .Item(j).cléComparaison.Length > 5) OrElse (.Item(j).cléComparaison.Contains(nameRowPrenomNomComplet) AndAlso nameRowPrenomNomComplet.Length > 5)

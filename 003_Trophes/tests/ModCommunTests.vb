@@ -20,7 +20,7 @@ Public Class ModCommunTests
 
     <Fact>
     Public Sub LesTextesSeComparentEtSeFormatent()
-        Assert.True(JaroWrinklerDistance("ABC", "ABD") > 0.8)
+        Assert.True(JaroWinklerDistance("ABC", "ABD") > 0.8)
         Assert.Equal({False, True}, {ContainsUnicodeCharacter("Été"), ContainsUnicodeCharacter("Ω")})
         Assert.Equal("iel", MessageFormatICU("{g, select, m{il} f{elle} other{iel}}", "g", "x", "fr"))
     End Sub
