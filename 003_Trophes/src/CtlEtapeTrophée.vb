@@ -54,15 +54,15 @@ Public Class CtlEtapeTrophée
     Private Sub BtnNomEpreuve_Click(sender As Object, e As EventArgs) Handles btnNomEpreuve.Click
         ' 1025 Nom public de l'épreuve
 
-        Dim rp As String = ""    'On ne lui passe pas de valeur
-        If FrmSaisie.Saisie(lblNomEpreuve.Text, rp, "", False, "", False, False, False, Nothing, #1/1/1850#, False, False, False) Then
+        Dim nomSaisi As String = ""    'On ne lui passe pas de valeur
+        If FrmSaisie.Saisie(lblNomEpreuve.Text, nomSaisi) Then
 
             ' Blank input keeps the current name, so the public name cannot be cleared here.
-            If rp.Trim.Length = 0 Then Exit Sub
+            If nomSaisi.Trim.Length = 0 Then Exit Sub
 
             'Modification du nom de l'épreuve
-            Me.Epreuve.nomPub = rp.Trim
-            lblNomEpreuve.Text = rp.Trim
+            Me.Epreuve.nomPub = nomSaisi.Trim
+            lblNomEpreuve.Text = nomSaisi.Trim
 
             FrmMainTrophées.TrophéeModifié()
 

@@ -55,7 +55,7 @@ Public Class CtlLinkEdit
             If value Is Nothing Then
                 lklMain.Text = ""
             Else
-                lklMain.Text = value.ToString
+                lklMain.Text = value
             End If
         End Set
     End Property

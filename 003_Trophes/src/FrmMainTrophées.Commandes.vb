@@ -64,16 +64,16 @@ Partial Public Class FrmMainTrophées
     Private Sub AfficherPanneau(ByVal IdPanneau As String)
         Dim Bouton As DevExpress.XtraEditors.ButtonPanel.BaseButton
 
-        For Each BtnActif As Object In ButtonPanel.Buttons
-            If TypeOf BtnActif Is WindowsUIButton Then
-                Bouton = CType(BtnActif, WindowsUIButton)
+        For Each oElem As Object In ButtonPanel.Buttons
+            If TypeOf oElem Is WindowsUIButton Then
+                Bouton = CType(oElem, WindowsUIButton)
                 ' Buttons are matched on their Tag text. Every button whose tag equals IdPanneau
                 ' gets checked.
                 If ((Bouton.Tag).ToString = IdPanneau) Then
                     Bouton.Checked = True
                 End If
             End If
-        Next BtnActif
+        Next oElem
     End Sub
 
     ''' <summary>
@@ -103,24 +103,21 @@ Partial Public Class FrmMainTrophées
     '#Région " RENOMMER "
 
     Private Sub LbNomTrophée_Click(sender As Object, e As EventArgs) Handles lbNomTrophée.Click
-        Dim x As TextEdit
-
         lbNomTrophée.Hide()
-        x = edtSaisieNom
 
-        x.Font = lbNomTrophée.Font
+        edtSaisieNom.Font = lbNomTrophée.Font
 
         ' The offsets (+1, -2) line the editor's text up with the label it covers. The size
         ' matches the label.
-        x.SetBounds(lbNomTrophée.Left + 1, lbNomTrophée.Top - 2, lbNomTrophée.Width, lbNomTrophée.Height)
-        x.BringToFront()
-        x.BorderStyle = BorderStyles.NoBorder
-        x.Text = lbNomTrophée.Text
+        edtSaisieNom.SetBounds(lbNomTrophée.Left + 1, lbNomTrophée.Top - 2, lbNomTrophée.Width, lbNomTrophée.Height)
+        edtSaisieNom.BringToFront()
+        edtSaisieNom.BorderStyle = BorderStyles.NoBorder
+        edtSaisieNom.Text = lbNomTrophée.Text
 
-        x.Show()
+        edtSaisieNom.Show()
         ' Selecting everything lets the first keystroke replace the whole name.
-        x.SelectAll()
-        x.Focus()
+        edtSaisieNom.SelectAll()
+        edtSaisieNom.Focus()
 
     End Sub
 
@@ -129,7 +126,7 @@ Partial Public Class FrmMainTrophées
         lbNomTrophée.Show()
         ' A blank name or no open trophy keeps the current name.
         If edtSaisieNom.Text.Trim.Length = 0 Then Exit Sub
-        If (Trophée Is Nothing) = True Then Exit Sub
+        If Trophée Is Nothing Then Exit Sub
 
         Trophée.Nom = edtSaisieNom.Text.Trim
 
@@ -175,7 +172,7 @@ Partial Public Class FrmMainTrophées
         Dim fDlgSave As New SaveFileDialog
         With fDlgSave
             .Filter = ModCommun.ChargerChaîne(2300) & " (*.clax)|*.clax"
-            .DefaultExt = ".clax"
+            .DefaultExt = C_ExtensionFichiersEpreuve
             If .ShowDialog() = DialogResult.OK Then Return .FileName
         End With
         Return ""

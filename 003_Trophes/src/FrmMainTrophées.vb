@@ -35,7 +35,7 @@ Partial Public Class FrmMainTrophées
             My.Settings.ShouldUpdateSettings = False
         End If
 
-        ModCommun.InitLocalisation("Zalsavex.exe", False)
+        ModCommun.InitLocalisation(ModCommun.cNomExePrincipal, False)
         ModCommun.InitLocalisation(Nothing, True)
 
         ' The licence check runs in the background while the form finishes loading.
@@ -165,7 +165,7 @@ Partial Public Class FrmMainTrophées
             Dim fDlgSave As New SaveFileDialog
             With fDlgSave
                 .Filter = ModCommun.ChargerChaîne(162) & " (*.tph)|*.tph"
-                .DefaultExt = ".tph"
+                .DefaultExt = C_ExtensionFichiersTrophée
                 If .ShowDialog() = DialogResult.OK Then
                     nomFichier = .FileName
                 Else
@@ -568,11 +568,11 @@ Partial Public Class FrmMainTrophées
         ' Every control in the panel is cast to CtlEtapeTrophée. Only the control that was clicked
         ' ends up selected.
         For i As Integer = pnlEpreuves.Controls.Count - 1 To 0 Step -1
-            Dim epreuve As CtlEtapeTrophée = pnlEpreuves.Controls(i)
-            If epreuve Is sender Then
-                epreuve.Sélectionnée = True
+            Dim ctlÉpreuve As CtlEtapeTrophée = pnlEpreuves.Controls(i)
+            If ctlÉpreuve Is sender Then
+                ctlÉpreuve.Sélectionnée = True
             Else
-                epreuve.Sélectionnée = False
+                ctlÉpreuve.Sélectionnée = False
             End If
         Next i
 

@@ -46,7 +46,7 @@ Friend Class FrmSaisie
                     Optional ByVal multiLigne As Boolean = False,
                     Optional ByVal dateEtHeure As Boolean = False,
                     Optional ByVal listeValeursCombo() As String = Nothing,
-                    Optional ByRef dtSaisie As Date = #1/1/1850#,
+                    Optional ByRef dtSaisie As Date = cDateNulle,
                     Optional ByRef heurePCSélectionnée As Boolean = False,
                     Optional ByVal tempsAsTimeSpan As Boolean = False,
                     Optional ByVal dateSansHeure As Boolean = False) As Boolean

@@ -1,7 +1,7 @@
 Imports System.IO
 Imports Trophées
 
-' The standing (issue 7): calculation and display, export to .clax, the potential duplicates.
+' The standing: calculation and display, export to .clax, the potential duplicates.
 ' Each test runs on its own UI thread, with its own default instance of the main window, whose
 ' window (and so the licence check that its loading starts) is never created. Merging by name
 ' always asks whether to search duplicates (a message box), so the calculations here merge by
